@@ -1,0 +1,14 @@
+using System.Collections.Generic;
+using JalvaDor.TickDataFile;
+using Common.Types;
+
+namespace Common.Network
+{
+    /// <summary>
+    /// Supplies the bars that answer a history request on the server side.
+    /// </summary>
+    public interface IDAWServerHistory
+    {
+        List<BarData> GetHistory(HistoryDataRequest histDataRequest);
+    }
+}
