@@ -1,5 +1,5 @@
 using System.Collections.Generic;
-using JalvaDor.TickDataFile;
+using static JalvaDor.TickDataFile;
 using Common.Types;
 
 namespace Common.Network

@@ -22,5 +22,5 @@ namespace Common.Types
     /// <param name="o">an optional argument to pass</param>
     public delegate void CallbackProc(object o);
 
-    public enum Periodicity { Second, Minute, Hour, Day, Week, Month };
+    public enum Periodicity { Second, Minute, Hour, Day, Week, Month, None };
 }
