@@ -1,6 +1,9 @@
 Partial Class ctlWelvarix
     Inherits System.Windows.Forms.UserControl
 
+    Private components As System.ComponentModel.IContainer
+    Public m_ctlData As ctlData
+
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

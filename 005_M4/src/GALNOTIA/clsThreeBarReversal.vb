@@ -4,7 +4,6 @@ Imports STOCKCHARTXLib
 Imports System.Data
 Imports System.Math
 
-Namespace Global.GALNOTIA
 	''' <summary>
 	''' Calculates the stop loss of not-profitable trades
 	''' </summary>
@@ -539,4 +538,3 @@ Namespace Global.GALNOTIA
 #End Region
 
 	End Class
-End Namespace

@@ -7,7 +7,6 @@ Imports System.Media
 Imports ChartDirector
 Imports System.Data.Common
 
-Namespace Global.GALNOTIA
 Partial Public Class ctlWelvarix
     Inherits System.Windows.Forms.UserControl
 
@@ -702,4 +701,3 @@ Partial Public Class ctlWelvarix
 #End Region
 
 End Class
-    End Namespace
