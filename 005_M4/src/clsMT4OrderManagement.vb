@@ -139,6 +139,14 @@ Public Class clsMT4OrderManagement
     End Function
 
     ''' <summary>
+    ''' Sends the order with no stop loss or take profit; callers set them afterwards with
+    ''' ModifyOrder.
+    ''' </summary>
+    Public Function OrderSend(ByRef lastError As String) As Integer
+        Return OrderSend(lastError, 0, 0)
+    End Function
+
+    ''' <summary>
     ''' Stop and take profit are stored so ModifyOrder can reuse them. This overload sends all
     ''' prices exactly as given, without normalizing them. A ticket of zero or below means the order
     ''' was rejected, and only then is lastError filled.

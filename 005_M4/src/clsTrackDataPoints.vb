@@ -35,7 +35,7 @@ Public Class clsTrackDataPoints
 
         For idx = 0 To m_currentNumberOfPoints - 1
 
-            ret(idx) = m_pointData(idx).getRSForCurrency(currencyID)
+            ret(idx) = m_pointData(idx).strengthAtCurrency(currencyID)
 
         Next
 
@@ -53,7 +53,7 @@ Public Class clsTrackDataPoints
         ' exceed the stored points, or indexing throws.
         For idx = startPoint To startPoint + numberOfPoints - 1
 
-            ret(count) = m_pointData(idx).getRSForCurrency(currencyID)
+            ret(count) = m_pointData(idx).strengthAtCurrency(currencyID)
             count += 1
 
         Next
@@ -67,7 +67,7 @@ Public Class clsTrackDataPoints
 
         ' Reads the last slot of the array rather than the last counted point, and needs at least
         ' one point stored.
-        Return m_pointData(m_pointData.Length - 1).getRSForCurrency(currencyID)
+        Return m_pointData(m_pointData.Length - 1).strengthAtCurrency(currencyID)
 
     End Function
 
@@ -419,7 +419,7 @@ Public Class clsTrackDataPoints
         For idx = 0 To m_currentNumberOfPoints - 1
             ' The result is positive when currency1 is stronger. Example: EUR 0.8 and USD -0.3
             ' give 1.1.
-            ret(idx) = m_pointData(idx).getCurrentStrength(currency1) - m_pointData(idx).getCurrentStrength(currency2)
+            ret(idx) = m_pointData(idx).strengthAtCurrency(currency1) - m_pointData(idx).strengthAtCurrency(currency2)
         Next
 
         Return ret
@@ -436,7 +436,7 @@ Public Class clsTrackDataPoints
         count = 0
         ' The same range rule applies: the range must lie within the stored points.
         For idx = startPoint To startPoint + numberOfPoints - 1
-            ret(count) = m_pointData(idx).getCurrentStrength(currency1) - m_pointData(idx).getCurrentStrength(currency2)
+            ret(count) = m_pointData(idx).strengthAtCurrency(currency1) - m_pointData(idx).strengthAtCurrency(currency2)
             count += 1
         Next
 
@@ -448,7 +448,7 @@ Public Class clsTrackDataPoints
                                                                       ByVal currency1 As String,
                                                                       ByVal currency2 As String) As Double
         ' Needs the rs values of both currencies already set on this point.
-        Return currentPointInTime.getCurrentStrength(currency1) - currentPointInTime.getCurrentStrength(currency2)
+        Return currentPointInTime.strengthAtCurrency(currency1) - currentPointInTime.strengthAtCurrency(currency2)
     End Function
 
 End Class

@@ -1471,7 +1471,7 @@ InvalidDataSource:
 
 #Region " StockCharts (keyboard actions) "
 
-    Private Sub ZoomByPercent(Optional ByVal percent As Integer = 10)
+    Friend Sub ZoomByPercent(Optional ByVal percent As Integer = 10)
         Dim isOut As Boolean
         Dim change As Integer
         Dim numberOfRecords2 As Integer
@@ -1532,7 +1532,7 @@ InvalidDataSource:
         StockChartX1.Update()
     End Sub
 
-    Private Sub ScrollByPercent(Optional ByVal percent As Integer = 10)
+    Friend Sub ScrollByPercent(Optional ByVal percent As Integer = 10)
         Dim isLeft As Boolean
         Dim change As Integer
         Dim numberOfRecords2 As Integer

@@ -42,6 +42,12 @@ Public Class ctlFXDB
         FXTMap
         Matrix
         TPDots
+        Indic_SSL = SweetSpotLines
+        Indic_DynamicRS = DynamicRS
+        Indic_TMeter = TMeter
+        Indic_ThreeBarReversal = ThreeBarReversal
+        Indic_PatternTP = TPDots
+        Indic_FXTMap = FXTMap
     End Enum
     ''' <summary>
     ''' Types currently drawn on the chart. Apply methods that draw series call RemoveIndicator
@@ -469,7 +475,7 @@ Public Class ctlFXDB
             For sessNumber As Integer = 0 To oSweetSpotLines.lstUSASessions.Count - 1
                 Dim listIndex As Integer = 0
                 objLabel = String.Format("USASession {0}{1}", sessNumber + 1, listIndex)
-                ' A horizontal line at the session price from record 0 to 9999 on panel 0. Colour,
+                ' A vertical line at the session's first record, from price 0 to 9999, on panel 0. Colour,
                 ' style and selectability are then set under CHART_POLYGON, the same type
                 ' RemoveIndicator removes by.
                 m_ctlChart.StockChartX1.DrawTrendLine(listIndex, 0, oSweetSpotLines.lstUSASessions(sessNumber), 9999, oSweetSpotLines.lstUSASessions(sessNumber), objLabel)

@@ -359,7 +359,7 @@ Public Class xDataServerClient
 #End Region 'GetRealTimeQuotes
 
 #Region "OptionHelpers"
-  Private Function GetBarCountByDateInterval(ByVal per As Periodicity, ByVal barSize As Integer, ByVal dtStart As Date, ByVal dtEnd As Date) As Integer
+  Friend Shared Function GetBarCountByDateInterval(ByVal per As Periodicity, ByVal barSize As Integer, ByVal dtStart As Date, ByVal dtEnd As Date) As Integer
     Select Case per
       Case Periodicity.Intra
         ' Example: 120 minutes with barSize 5 gives 24 bars. For H, 600 minutes with barSize 2

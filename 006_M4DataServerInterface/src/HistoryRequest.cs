@@ -1,5 +1,4 @@
 using M4.DataServer.Interface;
-using M4.DataServer.Commons;
 
 namespace M4.DataServer.Interface {
     /// <summary>

@@ -11,6 +11,9 @@ namespace M4.DataServer.Interface
 		Daily = 4,
 		Weekly = 5,
 		Monthly = 6,
+		// The names the callers use for the same values.
+		Second = Secondly, Minute = Minutely, Minutes = Minutely, Intra = Minutely, Hour = Hourly, H = Hourly,
+		Day = Daily, D = Daily, DailyInt = Daily, Week = Weekly, W = Weekly, Month = Monthly,
 
 	}
 

@@ -260,9 +260,9 @@ namespace RTDataFeed
             ddfplus.Connection.Password = Password;
             cache.Clear();
 
-            string TestServer = "http://www.ddfplus.com/getdataserver.htx?username=" + UserID;
+            string TestServer = Properties.Settings.Default.DataServerLookupUrl + "?username=" + UserID;
             ddfplus.Connection.Server = OpenURL(TestServer);
-            if (ddfplus.Connection.Server.Length < 5) { ddfplus.Connection.Server = "qs01.ddfplus.com"; }
+            if (ddfplus.Connection.Server.Length < 5) { ddfplus.Connection.Server = Properties.Settings.Default.DefaultQuoteServer; }
             else
             {
                 ddfplus.Connection.Server = ddfplus.Connection.Server.Substring(17);
@@ -291,8 +291,8 @@ namespace RTDataFeed
                 case PeriodicityType.Monthly: rPeriodicity = "monthly"; break;
             }
 
-            string URL = "http://datasrv.ddfplus.com/isv/data.htx";
-            if (ddfplus.Connection.Username.ToLower() == "demo") { URL = "http://platform.jalvador.com/data/demo.txt"; }
+            string URL = Properties.Settings.Default.HistoryUrl;
+            if (ddfplus.Connection.Username.ToLower() == "demo") { URL = Properties.Settings.Default.DemoHistoryUrl; }
 
             string QueryString = "?username=" + ddfplus.Connection.Username + "&password=" + ddfplus.Connection.Password + "&symbol=" + Symbol + "&data=" + rPeriodicity + "&databar=" + BarSize + "&datacount=" + BarCount;
 

@@ -283,7 +283,7 @@ namespace Common.Network
                         memBuffer.Write(ar, 0, nCnt);
                         if (errCode != SocketError.Success)
                         {
-                            if (errCode == SocketError.TimedOut)
+                            if (errCode == SocketError.TimedOut || errCode == SocketError.WouldBlock) // Mono reports a receive timeout as WouldBlock
                             {
                                 subscriber.Socket.Blocking = true;
                                 continue;                                

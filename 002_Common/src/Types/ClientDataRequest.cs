@@ -63,9 +63,9 @@ namespace Common.Types
             // skip chrRecordType and move to
             currentIndex += 1;
 
-            this.Exchange = System.Text.Encoding.ASCII.GetString(bytes, currentIndex, 15);
+            this.Exchange = System.Text.Encoding.ASCII.GetString(bytes, currentIndex, 15).Trim(new []{'\0'});
             currentIndex += 15;
-            this.Symbol = System.Text.Encoding.ASCII.GetString(bytes, currentIndex, 15);
+            this.Symbol = System.Text.Encoding.ASCII.GetString(bytes, currentIndex, 15).Trim(new []{'\0'});
             currentIndex += 15;
 
             bSubscribe = System.BitConverter.ToBoolean(bytes, currentIndex);

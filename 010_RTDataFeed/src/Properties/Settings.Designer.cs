@@ -15,11 +15,47 @@ namespace RTDataFeed.Properties {
         
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://platform.jalvador.com/data/service.asmx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/data/service.asmx")]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
         public string RTDataFeed_jalvador_platform_Service {
             get {
                 return ((string)(this["RTDataFeed_jalvador_platform_Service"]));
+            }
+        }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/getdataserver.htx")]
+        public string DataServerLookupUrl {
+            get {
+                return ((string)(this["DataServerLookupUrl"]));
+            }
+        }
+        
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("127.0.0.1:8740")]
+        public string DefaultQuoteServer {
+            get {
+                return ((string)(this["DefaultQuoteServer"]));
+            }
+        }
+        
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/isv/data.htx")]
+        public string HistoryUrl {
+            get {
+                return ((string)(this["HistoryUrl"]));
+            }
+        }
+        
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/data/demo.txt")]
+        public string DemoHistoryUrl {
+            get {
+                return ((string)(this["DemoHistoryUrl"]));
             }
         }
     }

@@ -132,7 +132,7 @@ namespace VersionUpgrader
                 }
                 else if (status == "Downloading")
                 {
-                    status = "Downloaded";
+                    theRow["Status"] = "Downloaded";
 
                     if (i > 0)
                     {
@@ -163,7 +163,7 @@ namespace VersionUpgrader
         {
             string fileName = System.IO.Path.GetFileName(fileFullName);
             string versionNo = System.IO.Path.GetDirectoryName(fileFullName);
-            versionNo = versionNo.Substring((versionNo.LastIndexOf(@"\")) + 1);
+            versionNo = versionNo.Substring((versionNo.LastIndexOf(Path.DirectorySeparatorChar)) + 1);
 
 
             WebClient webClient = new WebClient();
@@ -224,15 +224,15 @@ namespace VersionUpgrader
                     {
                         try
                         {
-                            FileInfo fileToDelete = new FileInfo(Application.StartupPath + @"\" + subDir + @"\" + newFiles[i].Name);
+                            FileInfo fileToDelete = new FileInfo(Application.StartupPath + @"\" + subDir.Name + @"\" + newFiles[i].Name);
                             if (fileToDelete.Exists)
                                 fileToDelete.Delete();
-                            if (!Directory.Exists(Application.StartupPath + @"\" + subDir))
+                            if (!Directory.Exists(Application.StartupPath + @"\" + subDir.Name))
                             {
-                                Directory.CreateDirectory(Application.StartupPath + @"\" + subDir);
+                                Directory.CreateDirectory(Application.StartupPath + @"\" + subDir.Name);
                             }
                             string oldFilename = newFiles[i].FullName;
-                            File.Copy(oldFilename, Application.StartupPath + @"\" + subDir + @"\" + newFiles[i].Name);
+                            File.Copy(oldFilename, Application.StartupPath + @"\" + subDir.Name + @"\" + newFiles[i].Name);
                             File.Delete(newFiles[i].FullName);
                         }
                         catch (Exception)
