@@ -111,6 +111,9 @@ namespace STOCKCHARTXLib
     /// </summary>
     public enum StudyType
     {
+        lsTrendLine = 0,
+        lsRectangle,
+        lsFibonacciRetracements,
     }
 
     public enum ParamType

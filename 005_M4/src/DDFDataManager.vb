@@ -36,6 +36,8 @@ Namespace Global
             Public Price As Double
             Public Bid As Double
             Public Ask As Double
+            Public High As Double
+            Public Low As Double
         End Class
 
         ''' <summary>
@@ -60,12 +62,12 @@ Namespace Global
             End Select
         End Function
 
-        Public Overridable Function GetHistory(ByVal symbol As String, ByVal subscriber As IDataSubscriber, ByVal per As Periodicity, ByVal barSize As Integer, ByVal barCount As Integer) As BarData()
+        Public Overridable Function GetHistory(ByVal symbol As String, ByVal subscriber As M4.IDataSubscriber, ByVal per As Periodicity, ByVal barSize As Integer, ByVal barCount As Integer) As BarData()
             Return Nothing
         End Function
 
         ''' <summary>
-        ''' Latest "bid", "ask" or "last" of a watched symbol; 0 when none has arrived.
+        ''' Latest "bid", "ask", "high", "low" or "last" of a watched symbol; 0 when none has arrived.
         ''' </summary>
         Public Function GetLatestItem(ByVal symbol As String, ByVal field As String) As Double
             Dim p As LatestPrice = Nothing
@@ -75,6 +77,8 @@ Namespace Global
             Select Case field.ToLowerInvariant()
                 Case "bid" : Return p.Bid
                 Case "ask" : Return p.Ask
+                Case "high" : Return p.High
+                Case "low" : Return p.Low
                 Case Else : Return p.Price
             End Select
         End Function

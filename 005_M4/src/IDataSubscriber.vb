@@ -1,4 +1,3 @@
-Imports System.Data.IDataReader
 Imports M4.ServiceReference1
 
 ''' <summary>

@@ -2245,15 +2245,15 @@ merr_Handler:
     End Property
 
 #End Region
-    Public Function MinPrice(ByVal panelIndex As Integer) As Double Implements Welvarix.Analysis.IChartDataProvider.MinPrice, Welvarix.Analysis.IChartPlotter.MinPrice
+    Public Function MinPrice(ByVal panelIndex As Integer) As Double Implements Welvarix.Analysis.IChartDataProvider.MinPrice
         Return StockChartX1.GetPanelMinValue(panelIndex)
     End Function
 
-    Public Function MaxPrice(ByVal panelIndex As Integer) As Double Implements Welvarix.Analysis.IChartDataProvider.MaxPrice, Welvarix.Analysis.IChartPlotter.MaxPrice
+    Public Function MaxPrice(ByVal panelIndex As Integer) As Double Implements Welvarix.Analysis.IChartDataProvider.MaxPrice
         Return StockChartX1.GetPanelMaxValue(panelIndex)
     End Function
 
-    Public Sub EnforeceMinMaxPrice(ByVal panelIndex As Integer, ByVal min As Double, ByVal max As Double) Implements Welvarix.Analysis.IChartPlotter.EnforeceMinMaxPrice
+    Public Sub EnforeceMinMaxPrice(ByVal panelIndex As Integer, ByVal min As Double, ByVal max As Double) Implements Welvarix.Analysis.IChartDataProvider.EnforeceMinMaxPrice
         ' SetYScale takes max before min, the reverse of this method's parameter order.
         StockChartX1.SetYScale(panelIndex, max, min)
     End Sub
@@ -2389,7 +2389,7 @@ merr_Handler:
         Dim existingColor As Color
         Dim newColor As Color
 
-        existingColor = StockChartX1.ObjectColor(m_objectType, m_name)
+        existingColor = ColorTranslator.FromOle(StockChartX1.ObjectColor(m_objectType, m_name))
         newColor = frmColor.GetColor(existingColor)
         If existingColor <> newColor Then
             StockChartX1.ObjectColor(m_objectType, m_name) = ColorTranslator.ToOle(newColor)

@@ -253,7 +253,7 @@ Public Class ctlData
             m_QuoteTimes(sym) = t
             Dim bid As Double = m_Client.GetBid(sym)
             SyncLock m_latestPrices
-                m_latestPrices(sym) = New LatestPrice With {.Price = bid, .Bid = bid, .Ask = m_Client.GetAsk(sym)}
+                m_latestPrices(sym) = New LatestPrice With {.Price = bid, .Bid = bid, .Ask = m_Client.GetAsk(sym), .High = m_Client.GetHigh(sym), .Low = m_Client.GetLow(sym)}
             End SyncLock
             m_UnavailablePairs.ReportPairIsAvailable(sym)
 

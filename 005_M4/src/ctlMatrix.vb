@@ -26,8 +26,8 @@ Public Class ctlMatrix
         For col As Integer = 0 To TIMEFRAMES.Length - 1
             AddCaption(TIMEFRAMES(col), col * COLUMN_WIDTH, 0).Font = New Font(Me.Font, FontStyle.Bold)
             For row As Integer = 0 To INDICATORS.Length - 1
-                Place(labels(col * INDICATORS.Length + row), col * COLUMN_WIDTH, row + 1, 70).Text = INDICATORS(row)
-                Place(picts(row, col), col * COLUMN_WIDTH + 72, row + 1, 16)
+                Place(labels(col * INDICATORS.Length + row), col * COLUMN_WIDTH, row + 1, 74).Text = INDICATORS(row)
+                Place(picts(row, col), col * COLUMN_WIDTH + 76, row + 1, 16)
             Next
         Next
 

@@ -1,9 +1,7 @@
-Imports System.Windows.Media
 
 Public Class frmChartColors
     Dim selectedColor As System.Drawing.Color
     Dim currentChart As ctlChart
-    Dim currentWPFChart As frmWPFChart
     Dim seriesNames As ArrayList
     Dim seriesColors As ArrayList
     Dim lblColors As Windows.Forms.Label
@@ -34,30 +32,16 @@ Public Class frmChartColors
         cmdApply.Enabled = True
     End Sub
     Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApply.Click
-        ' The active document decides which chart field is used, so the form must have been built
-        ' with the matching constructor or the other chart field is Nothing.
-        If frmMain.m_ActiveDocumentName = "ctlFXDB" Then
-            Dim I As Integer = 0
-            For I = 0 To seriesNames.Count - 3
-                If seriesNames(I) <> String.Empty Then
-                    ' The classic chart takes series colors as OLE color integers.
-                    currentChart.StockChartX1.SeriesColor(CStr(seriesNames(I))) = System.Drawing.ColorTranslator.ToOle(CType(seriesColors(I), System.Drawing.Color))
-                    currentChart.StockChartX1.UpColor = CType(seriesColors(I), System.Drawing.Color)
-                    currentChart.StockChartX1.DownColor = CType(seriesColors(I + 1), System.Drawing.Color)
-                    Me.Close()
-                End If
-            Next
-        Else
-            Dim I As Integer = 0
-            For I = 0 To seriesNames.Count - 3
-                If seriesNames(I) <> String.Empty Then
-                    currentWPFChart.StockChartX1.SeriesColor(CStr(seriesNames(I)), CType(seriesColors(I), System.Windows.Media.Color))
-                    currentWPFChart.StockChartX1.UpColor = CType(seriesColors(I), System.Windows.Media.Color)
-                    currentWPFChart.StockChartX1.DownColor = CType(seriesColors(I + 1), System.Windows.Media.Color)
-                    Me.Close()
-                End If
-            Next
-        End If
+        Dim I As Integer = 0
+        For I = 0 To seriesNames.Count - 3
+            If seriesNames(I) <> String.Empty Then
+                ' The classic chart takes series colors as OLE color integers.
+                currentChart.StockChartX1.SeriesColor(CStr(seriesNames(I))) = System.Drawing.ColorTranslator.ToOle(CType(seriesColors(I), System.Drawing.Color))
+                currentChart.StockChartX1.UpColor = CType(seriesColors(I), System.Drawing.Color)
+                currentChart.StockChartX1.DownColor = CType(seriesColors(I + 1), System.Drawing.Color)
+                Me.Close()
+            End If
+        Next
 
     End Sub
 
@@ -68,18 +52,9 @@ Public Class frmChartColors
     Private Sub NColorElements_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NColorElements.Click
         lblSelected.BackColor = NColorElements.Color
         Dim colorName As String() = lblSelected.Name.Split(" "c)
-        Dim bc As New BrushConverter
-        Dim brush As SolidColorBrush = bc.ConvertFrom("#" + NColorElements.Color.Name)
 
-        ' The WPF view keeps System.Windows.Media.Color values in seriesColors, so the pane's
-        ' color goes through a hex string; the classic view stores the System.Drawing.Color as is.
         If colorName.Length >= 1 Then
-            If frmMain.m_ActiveDocumentName = "ctlFXDB" Then
-                seriesColors.Item(GetIndex()) = NColorElements.Color
-            Else
-                seriesColors.Item(GetIndex()) = CType(System.Windows.Media.ColorConverter.ConvertFromString(brush.ToString), System.Windows.Media.Color)
-            End If
-
+            seriesColors.Item(GetIndex()) = NColorElements.Color
         End If
     End Sub
 
@@ -88,14 +63,6 @@ Public Class frmChartColors
         Me.Palette = frmMain.NevronPalette
     End Sub
 
-    Public Sub New(ByVal seriesName As ArrayList, ByVal seriesColor As ArrayList, ByRef chart As frmWPFChart)
-        InitializeComponent()
-        Me.Palette = frmMain.NevronPalette
-        seriesNames = seriesName
-        seriesColors = seriesColor
-        currentWPFChart = chart
-        LoadChartColors()
-    End Sub
     Public Sub New(ByVal seriesName As ArrayList, ByVal seriesColor As ArrayList, ByRef chart As ctlChart)
         InitializeComponent()
         Me.Palette = frmMain.NevronPalette

@@ -12,7 +12,7 @@ Public Class frmMT4NewOrder
     Private priceDecimal As Integer = 0
     Private IsError As Boolean = False
 
-    Public Shared wpfChart As frmWPFChart
+    Public Shared wpfChart As Object
 
     Dim Portfolio As ctlPortfolio
     Dim DsWelvarix As WelvarixDs
@@ -20,7 +20,7 @@ Public Class frmMT4NewOrder
 
     Dim m_frmMain As frmMain
 
-    Public Sub New(ByVal chartSymbol As String, ByVal orderOption As String, ByVal price As Double, ByRef activeChart As frmWPFChart, ByRef mainFrm As frmMain)
+    Public Sub New(ByVal chartSymbol As String, ByVal orderOption As String, ByVal price As Double, ByRef activeChart As Object, ByRef mainFrm As frmMain)
         InitializeComponent()
 
         ' The leading "^" is removed so the symbol can be looked up by name in cboSymbols in

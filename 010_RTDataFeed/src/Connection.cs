@@ -350,6 +350,7 @@ namespace RTDataFeed
                 Stream strm = client.OpenRead(URL);
                 StreamReader srdr = new StreamReader(strm);
                 Results = srdr.ReadToEnd();
+                srdr.Close();
             }
             catch (WebException) { return Results; }
             return Results;

@@ -84,6 +84,12 @@ namespace MetaTraderStub
                 case RequestType.OrderProfit:
                     server.setResponse(account.Selected(account.Profit));
                     break;
+                case RequestType.OrderStopLoss:
+                    server.setResponse(account.Selected(o => o.StopLoss));
+                    break;
+                case RequestType.OrderTakeProfit:
+                    server.setResponse(account.Selected(o => o.TakeProfit));
+                    break;
                 case RequestType.OrderCommission:
                     server.setResponse(account.Selected(o => o.Commission));
                     break;

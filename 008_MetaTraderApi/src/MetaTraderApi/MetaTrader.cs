@@ -140,6 +140,16 @@ namespace MetaTraderApi
             return call(() => Server.OrderProfit());
         }
 
+        public double OrderStopLoss()
+        {
+            return call(() => Server.OrderStopLoss());
+        }
+
+        public double OrderTakeProfit()
+        {
+            return call(() => Server.OrderTakeProfit());
+        }
+
         public double OrderCommission()
         {
             return call(() => Server.OrderCommission());

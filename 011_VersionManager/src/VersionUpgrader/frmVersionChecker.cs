@@ -111,6 +111,7 @@ namespace VersionUpgrader
 
         private void frmVersionChecker_FormClosing(object sender, FormClosingEventArgs e)
         {
+            if (e.CloseReason == CloseReason.ApplicationExitCall) return;
             Application.Exit();
             Application.ExitThread();
         }
