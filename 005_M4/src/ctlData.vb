@@ -10,10 +10,6 @@ Public Class ctlData
     Public m_frmMain As frmMain
     Friend WithEvents OutputWindow1 As OutputWindow
     Public WithEvents m_Client As xDataServerClient
-    ''' <summary>
-    ''' The Barchart connection; Nothing while that feed is not in use.
-    ''' </summary>
-    Public DataFeed As Object
 
     Private Const HISTORY_TIMEOUT_MS As Integer = 30000
 
@@ -39,7 +35,8 @@ Public Class ctlData
     Private m_ConnectedSince As Date = Date.MinValue
 
     ''' <summary>
-    ''' True once the TIC Data Server has authorized this client and the watched symbols are subscribed.
+    ''' True once the feed is up (the TIC Data Server has authorized this client, or Barchart signed
+    ''' in) and the watched symbols are subscribed.
     ''' </summary>
     Public ReadOnly Property FeedReady() As Boolean
         Get
@@ -65,6 +62,8 @@ Public Class ctlData
             xDataServerClient.LoadSymbols()
             m_Client = New xDataServerClient(Me)
             Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_Client.ConnectToDSServer())
+        ElseIf frmMain.m_Datafeed = Constants.DATAFEED_BARCHART Then
+            StartBarchartFeed()
         End If
         tmrQuotes.Start()
     End Sub
@@ -199,14 +198,17 @@ Public Class ctlData
     End Sub
 
     Private Sub SubscribeWanted()
-        If m_Client Is Nothing Then Return
+        If m_Client Is Nothing AndAlso DataFeed Is Nothing Then Return
         SyncLock m_Wanted
+            Dim count As Integer = m_Subscribed.Count
             For Each sym As String In m_Wanted
                 If Not m_Subscribed.Contains(sym) Then
-                    m_Client.Subscribe(sym)
+                    If m_Client IsNot Nothing Then m_Client.Subscribe(sym)
                     m_Subscribed.Add(sym)
                 End If
             Next
+            ' Barchart takes the whole list of symbols at once.
+            If DataFeed IsNot Nothing AndAlso m_Subscribed.Count > count Then DataFeed.Symbols = String.Join(",", m_Subscribed)
         End SyncLock
     End Sub
 
@@ -227,8 +229,8 @@ Public Class ctlData
     ''' a watched symbol to its subscribers, a completed bar first.
     ''' </summary>
     Private Sub tmrQuotes_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrQuotes.Tick
-        If m_Client Is Nothing Then Return
-        If Not m_Client.Connected Then
+        If m_Client Is Nothing AndAlso DataFeed Is Nothing Then Return
+        If m_Client IsNot Nothing AndAlso Not m_Client.Connected Then
             m_ConnectedSince = Date.MinValue
             SyncLock m_Wanted
                 m_Subscribed.Clear()
@@ -247,13 +249,13 @@ Public Class ctlData
             symbols = New List(Of String)(m_Subscribed)
         End SyncLock
         For Each sym As String In symbols
-            Dim t As Date = m_Client.GetTime(sym)
+            Dim t As Date = If(m_Client Is Nothing, LatestTime(sym), m_Client.GetTime(sym))
             Dim last As Date
             If t = Date.MinValue OrElse (m_QuoteTimes.TryGetValue(sym, last) AndAlso last = t) Then Continue For
             m_QuoteTimes(sym) = t
-            Dim bid As Double = m_Client.GetBid(sym)
+            Dim bid As Double = If(m_Client Is Nothing, GetLatestItem(sym, "bid"), m_Client.GetBid(sym))
             SyncLock m_latestPrices
-                m_latestPrices(sym) = New LatestPrice With {.Price = bid, .Bid = bid, .Ask = m_Client.GetAsk(sym), .High = m_Client.GetHigh(sym), .Low = m_Client.GetLow(sym)}
+                If m_Client IsNot Nothing Then m_latestPrices(sym) = New LatestPrice With {.Price = bid, .Bid = bid, .Ask = m_Client.GetAsk(sym), .High = m_Client.GetHigh(sym), .Low = m_Client.GetLow(sym)}
             End SyncLock
             m_UnavailablePairs.ReportPairIsAvailable(sym)
 

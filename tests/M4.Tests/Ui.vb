@@ -59,7 +59,23 @@ Public Module Ui
         Return seen
     End Function
 
-    Public Function StartDataServer() As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" & DataServerExe & """ 127.0.0.1 1002") With {.UseShellExecute = False})
-    End Function
+    Private m_DataServer As Process
+
+    ''' <summary>
+    ''' Points the program's settings at this machine (as stubs/settings.sh does) and starts the
+    ''' data server stand-in on 127.0.0.1:1002 unless one already listens there.
+    ''' </summary>
+    Public Sub UseLocalDataServer()
+        Global.M4.frmMain.SaveM4Setting("HistoryServerAddress", "127.0.0.1")
+        Global.M4.frmMain.SaveM4Setting("TimeZone", "America/Chicago")
+        Try
+            Using probe As New Net.Sockets.TcpClient("127.0.0.1", 1002)
+            End Using
+            Return
+        Catch ex As Net.Sockets.SocketException
+        End Try
+        m_DataServer = Process.Start(New ProcessStartInfo("mono", """" & DataServerExe & """ 127.0.0.1 1002") With {.UseShellExecute = False})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not m_DataServer.HasExited Then m_DataServer.Kill()
+        Thread.Sleep(1500)
+    End Sub
 End Module

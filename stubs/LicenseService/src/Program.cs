@@ -46,9 +46,8 @@ namespace LicenseService
         {
             Program server = Start(args.Length > 0 ? args[0] : DefaultUrl);
             Console.WriteLine("Licence service (refuses every key) at " + (args.Length > 0 ? args[0] : DefaultUrl));
-            Console.WriteLine("Press Enter to stop.");
-            Console.ReadLine();
-            server.Stop();
+            Console.WriteLine("Stop it with Ctrl-C.");
+            Thread.Sleep(Timeout.Infinite);
         }
 
         public static Program Start(string url)

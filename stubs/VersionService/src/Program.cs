@@ -6,6 +6,7 @@
 using System;
 using System.IO;
 using System.ServiceModel;
+using System.Threading;
 using VersionManager.WelvarixService;
 
 namespace VersionService
@@ -21,9 +22,8 @@ namespace VersionService
             int port = args.Length > 1 ? int.Parse(args[1]) : 8733;
             Program server = Start(releases, port);
             Console.WriteLine("Version service at " + server.host.BaseAddresses[0] + ", releases from " + Path.GetFullPath(releases));
-            Console.WriteLine("Press Enter to stop.");
-            Console.ReadLine();
-            server.Stop();
+            Console.WriteLine("Stop it with Ctrl-C.");
+            Thread.Sleep(Timeout.Infinite);
         }
 
         public static Program Start(string releasesFolder, int port)
