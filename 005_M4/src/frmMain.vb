@@ -518,7 +518,7 @@ Public Class frmMain
 #Region "MetaTrader"
     Private Sub mnuNewOrder_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuNewOrder.Click
         Dim chart As ctlChart = ActiveChart()
-        Dim f As New frmMT4NewOrder(Me, "All", If(chart Is Nothing, "", chart.m_Symbol))
+        Dim f As New frmMT4NewOrder(Me, "All", If(chart Is Nothing, Constants.CURRENCY_TYPE_EUR_USD, chart.m_Symbol))
         f.Show(Me)
     End Sub
 
@@ -527,8 +527,7 @@ Public Class frmMain
     ''' </summary>
     Public Function IsMT4ApiInstalled() As Boolean
         Try
-            Dim mt As New MetaTraderApi.MetaTrader(Nothing, 0)
-            m_IsMt4ApiInstalled = True
+            m_IsMt4ApiInstalled = New MetaTraderApi.MetaTrader(Nothing, 0).IsConnected()
         Catch ex As Exception
             m_IsMt4ApiInstalled = False
         End Try

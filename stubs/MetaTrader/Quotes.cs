@@ -1,6 +1,9 @@
-// Part of the MetaTrader 4 terminal stand-in: the prices the simulated account trades at.
+// Part of the MetaTrader 4 terminal stand-in: the prices the simulated account trades at, the
+// opening prices of the data server stand-in's prices.csv (copied next to the program).
 using System;
 using System.Collections.Generic;
+using System.Globalization;
+using System.IO;
 
 namespace MetaTraderStub
 {
@@ -18,23 +21,22 @@ namespace MetaTraderStub
         private const int SpreadPoints = 20;
 
         /// <summary>
-        /// Fixed starting bids. The quotes stay where they start, so pending orders wait and open
-        /// orders' profit comes from the spread and their side alone.
+        /// The bid of each symbol is the open of its line "symbol,point,open,..." in prices.csv. The
+        /// quotes stay where they start, so pending orders wait and open orders' profit comes from
+        /// the spread and their side alone.
         /// </summary>
-        private static readonly Dictionary<string, double> StartingBids = new Dictionary<string, double>
-        {
-            { "EURUSD", 1.10000 }, { "GBPUSD", 1.27000 }, { "AUDUSD", 0.66000 }, { "NZDUSD", 0.61000 },
-            { "USDJPY", 150.000 }, { "USDCHF", 0.88000 }, { "USDCAD", 1.36000 }, { "EURJPY", 165.000 },
-            { "GBPJPY", 190.500 }, { "EURGBP", 0.86600 }
-        };
-
         public static Dictionary<string, Quote> Load()
         {
             var quotes = new Dictionary<string, Quote>();
-            foreach (var bid in StartingBids)
+            foreach (var line in File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "prices.csv")))
             {
-                var point = bid.Key.EndsWith("JPY") ? 0.001 : 0.00001;
-                quotes[bid.Key] = new Quote { Bid = bid.Value, Ask = Math.Round(bid.Value + SpreadPoints * point, 5) };
+                if (line.Trim().Length == 0 || line.StartsWith("#"))
+                    continue;
+                var fields = line.Split(',');
+                var symbol = fields[0].Trim();
+                var bid = double.Parse(fields[2], CultureInfo.InvariantCulture);
+                var point = symbol.EndsWith("JPY") ? 0.001 : 0.00001;
+                quotes[symbol] = new Quote { Bid = bid, Ask = Math.Round(bid + SpreadPoints * point, 5) };
             }
             return quotes;
         }

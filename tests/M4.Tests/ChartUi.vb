@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports M4
 Imports M4.DataServer.Interface
 
@@ -92,11 +93,23 @@ Public Module ChartUi
     End Sub
 
     ''' <summary>
+    ''' A left click on a control, by default in its middle.
+    ''' </summary>
+    Public Sub Tap(ByVal target As Control, Optional ByVal at As Point? = Nothing)
+        Dim p As Point = If(at, New Point(target.Width \ 2, target.Height \ 2))
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(target, New Object() {args})
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(target, New Object() {args})
+        GetType(Control).GetMethod("OnClick", flags).Invoke(target, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
     ''' Picks an item of a toolbar combo as a user does, which commits the selection.
     ''' </summary>
     Public Sub Pick(ByVal combo As Nevron.UI.WinForm.Controls.NComboBoxCommand, ByVal text As String)
         Dim box As ComboBox = CType(combo.HostedControl, ComboBox)
-        box.SelectedIndex = box.FindStringExact(text)
+        box.SelectedIndex = combo.Items.IndexOf(text)
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, New Object() {EventArgs.Empty})
     End Sub
 

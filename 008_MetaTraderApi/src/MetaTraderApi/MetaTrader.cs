@@ -44,8 +44,8 @@ namespace MetaTraderApi
     /// <summary>
     /// Client of the terminal's ServerMethods object, reached over .NET Remoting (TCP). A null host
     /// means localhost and port 0 means 55555, the port the terminal side opens by default. The
-    /// constructor makes one call, so it throws when the terminal cannot be reached; that failure,
-    /// here or in any later call, comes as "Unable connect to 'host:port'".
+    /// constructor only makes the proxy; a call made while the terminal cannot be reached throws
+    /// "Unable connect to 'host:port'".
     /// </summary>
     public class MetaTrader
     {
@@ -64,7 +64,11 @@ namespace MetaTraderApi
                     ChannelServices.RegisterChannel(new TcpClientChannel(), false);
             }
             Server = (ServerMethods)Activator.GetObject(typeof(ServerMethods), "tcp://" + Address + "/ServerMethods");
-            call(() => Server.IsConnected());
+        }
+
+        public bool IsConnected()
+        {
+            return call(() => Server.IsConnected());
         }
 
         private T call<T>(Func<T> method)
