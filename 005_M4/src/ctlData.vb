@@ -231,10 +231,8 @@ Public Class ctlData
     Private Sub tmrQuotes_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrQuotes.Tick
         If m_Client Is Nothing AndAlso DataFeed Is Nothing Then Return
         If m_Client IsNot Nothing AndAlso Not m_Client.Connected Then
+            ' The symbols stay subscribed: after a lost connection the client subscribes them again.
             m_ConnectedSince = Date.MinValue
-            SyncLock m_Wanted
-                m_Subscribed.Clear()
-            End SyncLock
             Return
         End If
         ' Connected is set before the authentication answer; a second tick later the answer is in.

@@ -519,7 +519,8 @@ Public Class frmMain
     Private Sub mnuNewOrder_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuNewOrder.Click
         Dim chart As ctlChart = ActiveChart()
         Dim f As New frmMT4NewOrder(Me, "All", If(chart Is Nothing, Constants.CURRENCY_TYPE_EUR_USD, chart.m_Symbol))
-        f.Show(Me)
+        ' The form closes itself when it cannot reach MetaTrader (after the installation steps).
+        If Not f.IsDisposed Then f.Show(Me)
     End Sub
 
     ''' <summary>

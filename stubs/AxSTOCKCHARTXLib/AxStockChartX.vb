@@ -1236,7 +1236,7 @@ Public Class AxStockChartX
                 New XAttribute("record2", o.Record2), New XAttribute("value2", Num(o.Value2)),
                 New XAttribute("x", o.X), New XAttribute("y", o.Y), New XAttribute("text", o.Text),
                 New XAttribute("color", o.Color), New XAttribute("weight", o.Weight), New XAttribute("style", o.Style),
-                New XAttribute("selectable", o.Selectable)))
+                New XAttribute("selectable", o.Selectable), New XAttribute("study", o.Study)))
         Next
         root.Save(fileName)
         m_changed = False
@@ -1290,7 +1290,8 @@ Public Class AxStockChartX
                 .Kind = Int(el, "kind"), .Panel = Int(el, "panel"), .Record1 = Int(el, "record1"), .Value1 = Dbl(el, "value1"),
                 .Record2 = Int(el, "record2"), .Value2 = Dbl(el, "value2"), .X = Int(el, "x"), .Y = Int(el, "y"),
                 .Text = el.Attribute("text").Value, .Color = Int(el, "color"), .Weight = Int(el, "weight"),
-                .Style = Int(el, "style"), .Selectable = Bool(el, "selectable")})
+                .Style = Int(el, "style"), .Selectable = Bool(el, "selectable"),
+                .Study = If(el.Attribute("study") Is Nothing, -1, Int(el, "study"))})
         Next
         m_viewSpan = Int(root, "viewSpan")
         m_viewOffset = Int(root, "viewOffset")

@@ -29,7 +29,7 @@ namespace MetaTraderStub
         private const double CommissionPerLot = 7;
 
         private const int OP_BUY = 0, OP_SELL = 1, OP_BUYLIMIT = 2, OP_SELLLIMIT = 3, OP_BUYSTOP = 4, OP_SELLSTOP = 5;
-        private const int ERR_NO_RESULT = 1, ERR_INVALID_TRADE_PARAMETERS = 3, ERR_INVALID_STOPS = 130,
+        private const int ERR_NO_RESULT = 1, ERR_INVALID_TRADE_PARAMETERS = 3, ERR_INVALID_PRICE = 129, ERR_INVALID_STOPS = 130,
             ERR_INVALID_TRADE_VOLUME = 131, ERR_NOT_ENOUGH_MONEY = 134, ERR_REQUOTE = 138,
             ERR_INVALID_FUNCTION_PARAMVALUE = 4051, ERR_NO_ORDER_SELECTED = 4105, ERR_UNKNOWN_SYMBOL = 4106,
             ERR_INVALID_TICKET = 4108;
@@ -52,6 +52,7 @@ namespace MetaTraderStub
                 case 0: return "no error";
                 case ERR_NO_RESULT: return "no result";
                 case ERR_INVALID_TRADE_PARAMETERS: return "invalid trade parameters";
+                case ERR_INVALID_PRICE: return "invalid price";
                 case ERR_INVALID_STOPS: return "invalid stops";
                 case ERR_INVALID_TRADE_VOLUME: return "invalid trade volume";
                 case ERR_NOT_ENOUGH_MONEY: return "not enough money";
@@ -205,6 +206,8 @@ namespace MetaTraderStub
             }
             else
             {
+                if (price <= 0)
+                    return fail(ERR_INVALID_PRICE, -1);
                 if (!pendingPriceValid(cmd, price, quote) || !stopsValid(cmd, price, stoploss, takeprofit))
                     return fail(ERR_INVALID_STOPS, -1);
                 order.OpenPrice = price;

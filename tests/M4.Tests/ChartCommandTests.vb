@@ -30,7 +30,7 @@ Public Class ChartCommandTests
                        Assert.Equal(0.0005, x.PriceStyleParam(0))
 
                        ' Cancelled, the style is set and the parameters stay.
-                       Console.WriteLine(String.Join(",", Answering(Sub() Pick(main.cboPriceStyles, "Point && Figure"), Click("Cancel"))))
+                       Answering(Sub() Pick(main.cboPriceStyles, "Point && Figure"), Click("Cancel"))
                        Assert.Equal(PriceStyle.psPointAndFigure, x.PriceStyle)
                        Assert.Equal(0.0005, x.PriceStyleParam(0))
 
@@ -211,7 +211,7 @@ Public Class ChartCommandTests
                        Assert.Equal({"Object Property"}, Answering(Sub() main.mnuHarmonicZones.PerformClick(), Answer("50")))
                        Assert.Equal(50, chart.HarmonicZonesFrameSize)
                        Assert.True(x.GetObjectCount(ObjectType.objLine) > lines)
-                       Console.WriteLine(String.Join(",", Answering(Sub() main.mnuHarmonicZones.PerformClick(), Answer("0"))))
+                       Answering(Sub() main.mnuHarmonicZones.PerformClick(), Answer("0"))
                        Assert.Equal(0, chart.HarmonicZonesFrameSize)
                        Assert.Equal(lines, x.GetObjectCount(ObjectType.objLine))
                    End Using
@@ -223,9 +223,7 @@ Public Class ChartCommandTests
         UseLocalDataServer()
         Ui.Run(Sub()
                    Using main As New frmMain
-                       main.Show()
-                       Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
-                       Dim chart As ctlChart = main.LoadChart(New ChartSelection With {.Symbol = "EURUSD", .Periodicity = Periodicity.Hourly, .Interval = 1, .startDate = Date.Now.AddDays(-3), .endDate = Date.Now})
+                       Dim chart As ctlChart = OpenChart(main, New ChartSelection With {.Symbol = "EURUSD", .Periodicity = Periodicity.Hourly, .Interval = 1, .startDate = Date.Now.AddDays(-3), .endDate = Date.Now})
                        Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                        Dim days As New List(Of Integer)
                        For r As Integer = 2 To x.RecordCount

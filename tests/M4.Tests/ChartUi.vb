@@ -9,13 +9,19 @@ Imports M4.DataServer.Interface
 Public Module ChartUi
 
     ''' <summary>
-    ''' Shows the main window, waits for the data feed and opens a chart of ten hours of EURUSD
-    ''' 5 minute bars; call UseLocalDataServer first.
+    ''' Shows the main window (without the charts of the last session), waits for the data feed
+    ''' and opens a chart, by default of ten hours of EURUSD 5 minute bars; call UseLocalDataServer
+    ''' first.
     ''' </summary>
-    Public Function OpenChart(ByVal main As frmMain) As ctlChart
-        main.Show()
+    Public Function OpenChart(ByVal main As frmMain, Optional ByVal cs As ChartSelection? = Nothing) As ctlChart
+        frmMain.SkipStartupCharts = True
+        Try
+            main.Show()
+        Finally
+            frmMain.SkipStartupCharts = False
+        End Try
         Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
-        Dim chart As ctlChart = main.LoadChart(New ChartSelection With {.Symbol = "EURUSD", .Periodicity = Periodicity.Minutely, .Interval = 5, .startDate = Date.Now.AddHours(-10), .endDate = Date.Now})
+        Dim chart As ctlChart = main.LoadChart(If(cs, New ChartSelection With {.Symbol = "EURUSD", .Periodicity = Periodicity.Minutely, .Interval = 5, .startDate = Date.Now.AddHours(-10), .endDate = Date.Now}))
         Assert.NotNull(chart)
         Assert.Same(chart, main.ActiveChart())
         Return chart

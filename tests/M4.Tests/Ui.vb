@@ -1,5 +1,8 @@
 Imports System.Threading
 
+' The program's windows draw through one native graphics library: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs test code on one STA thread with a WinForms message loop, as the program runs, and
 ''' answers the program's message boxes with their default button.
@@ -66,6 +69,7 @@ Public Module Ui
     ''' data server stand-in on 127.0.0.1:1002 unless one already listens there.
     ''' </summary>
     Public Sub UseLocalDataServer()
+        Global.M4.frmMain.SaveM4Setting("Datafeed", Global.M4.Constants.DATAFEED_DS)
         Global.M4.frmMain.SaveM4Setting("HistoryServerAddress", "127.0.0.1")
         Global.M4.frmMain.SaveM4Setting("TimeZone", "America/Chicago")
         Try

@@ -32,6 +32,9 @@ Namespace My
             ' Lock the license so it cannot be edited via GUI components.
             Nevron.NLicenseManager.Instance.LockLicense = True
 
+            ' Exceptions on the UI thread reach Me_UnhandledException; those of other threads this handler.
+            AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf AppDomainUnhandledExceptionHandler
+
             If e.CommandLine IsNot Nothing AndAlso e.CommandLine.Count > 0 Then
                 ' Matches only an argument exactly equal to skipcharts, case-sensitive; the flag
                 ' is set before the main form is shown.
