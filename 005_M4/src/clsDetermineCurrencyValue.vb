@@ -139,11 +139,13 @@ Public Class clsDetermineCurrencyValue
         'UPDATED THIS WITH THE SPREADSHEET IDEAS WHICH ARE SOUND.
         'the new logic according to the spread sheet.
         Dim dCurrentPairPrice As Double
-        ' The pair is six letters with no separator, e.g. "EURJPY" gives "EUR" and "JPY". These
-        ' lines run before the Try, so Nothing or a pair shorter than three characters throws its
-        ' own exception instead of the wrapped one.
-        Dim sourceCurrency As String = currencyPair.Substring(0, 3) 'from first to second
-        Dim targetCurrency As String = currencyPair.Substring(3)
+        ' The pair is six letters with no separator after the feed's "^", e.g. "^EURJPY" gives
+        ' "EUR" and "JPY"; the crosses below are looked up with the same prefix. These lines run
+        ' before the Try, so Nothing or a pair shorter than three characters throws its own
+        ' exception instead of the wrapped one.
+        Dim prefix As String = If(currencyPair.StartsWith("^"), "^", "")
+        Dim sourceCurrency As String = currencyPair.Substring(prefix.Length, 3) 'from first to second
+        Dim targetCurrency As String = currencyPair.Substring(prefix.Length + 3)
         ' A pip is 0.0001, or 0.01 when JPY is on either side of the pair.
         Dim onepip As Double = 0.0001
         Dim source2target As Double = 0
@@ -208,7 +210,7 @@ Public Class clsDetermineCurrencyValue
                     firstCurrency = p_baseCurrency
                     SecondCurrency = targetCurrency
                     'Base currency + second currency in the pair into the first currency.
-                    Dim bcCurrencyPair As String = p_baseCurrency + targetCurrency
+                    Dim bcCurrencyPair As String = prefix + p_baseCurrency + targetCurrency
                     'Me is trading Data TIC Server
                     If frmMain.m_Datafeed = "TIC Data Server" Then
                         baseCurrencyPrice = m_ctlData.m_Client.GetAsk(bcCurrencyPair)
@@ -235,7 +237,7 @@ Public Class clsDetermineCurrencyValue
                         firstCurrency = targetCurrency
                         SecondCurrency = p_baseCurrency
                         'Second currency in the pair + Base currency into the first currency.
-                        Dim bcCurrencyPair As String = targetCurrency + p_baseCurrency
+                        Dim bcCurrencyPair As String = prefix + targetCurrency + p_baseCurrency
                         'Me is trading Data TIC Server
                         If frmMain.m_Datafeed = "TIC Data Server" Then
                             baseCurrencyPrice = m_ctlData.m_Client.GetAsk(bcCurrencyPair)

@@ -205,7 +205,7 @@ Public Class clsTMeter
     ''' </summary>
     Public Sub Update()
         If bError Then Return
-        Dim atrFast, atrSlow, maFast, maSlow, tmpData, rawRes As Double
+        Dim atrFast, atrSlow, lwmaFast, lwmaSlow, tmpData, rawRes As Double
 
         ' Compute next_res value
         ' First, calculate fast LWMA and slow LWMA
@@ -238,15 +238,15 @@ Public Class clsTMeter
         lineTop = shift
         lineBottom = -shift
 
-        maFast = LWMAUpdate(lstUpdate, MAFast) ' fast LWMA
-        maSlow = LWMAUpdate(lstUpdate, MASlow) ' slow LWMA
+        lwmaFast = LWMAUpdate(lstUpdate, MAFast) ' fast LWMA
+        lwmaSlow = LWMAUpdate(lstUpdate, MASlow) ' slow LWMA
 
         atrFast = ATRUpdate(MAFast)
         atrSlow = ATRUpdate(MASlow)
 
         If atrSlow = 0 Then Return
         ' Mult is the relative direction and volatility indicator
-        tmpData = 100 * (maFast - maSlow) * atrFast / maSlow / atrSlow
+        tmpData = 100 * (lwmaFast - lwmaSlow) * atrFast / lwmaSlow / atrSlow
 
         rawRes = tmpData
         If smoothing Then rawRes = (Math.Exp(2 * rawRes) - 1) / (Math.Exp(2 * rawRes) + 1) ' so the sma follows TMeter

@@ -667,7 +667,7 @@ Public Class AxStockChartX
         m_changed = True
     End Sub
 
-    ''' <summary>The user draws the study: a left press and release on the chart give its two points.</summary>
+    ''' <summary>The user draws the study: two left clicks on the chart give its two points.</summary>
     Public Sub DrawLineStudy(ByVal type As StudyType, ByVal key As String)
         m_study = type
         m_studyKey = key
@@ -828,7 +828,6 @@ Public Class AxStockChartX
         If e.Button = MouseButtons.Left Then
             Dim hit As ChartObject = HitObject(e.X, e.Y)
             m_selected = If(hit IsNot Nothing AndAlso hit.Selectable, hit, Nothing)
-            If m_studyKey IsNot Nothing Then m_studyStart = New ChartObject With {.Record1 = m_mouseRecord, .Value1 = GetYValueByPixel(e.Y), .Panel = m_currentPanel}
             Invalidate()
             RaiseEvent OnLButtonDown(Me, EventArgs.Empty)
         ElseIf e.Button = MouseButtons.Right Then
@@ -841,7 +840,9 @@ Public Class AxStockChartX
         MyBase.OnMouseUp(e)
         m_userEditing = False
         If e.Button = MouseButtons.Left Then
-            If m_studyKey IsNot Nothing AndAlso m_studyStart IsNot Nothing Then
+            If m_studyKey IsNot Nothing AndAlso m_studyStart Is Nothing Then
+                m_studyStart = New ChartObject With {.Record1 = m_mouseRecord, .Value1 = GetYValueByPixel(e.Y), .Panel = m_currentPanel}
+            ElseIf m_studyKey IsNot Nothing Then
                 Dim o As ChartObject = m_studyStart
                 o.Type = If(m_study = StudyType.lsRectangle, ObjectType.objRectangle, ObjectType.objLine)
                 o.Key = m_studyKey : o.Study = m_study : o.Color = ColorTranslator.ToOle(ChartForeColor)

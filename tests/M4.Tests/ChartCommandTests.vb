@@ -114,7 +114,7 @@ Public Class ChartCommandTests
     End Sub
 
     ''' <summary>
-    ''' A tool draws between a press and a release; the chart commands wait for the next click.
+    ''' A tool draws between two clicks; the chart commands wait until the second.
     ''' Delete asks first and No keeps the drawings.
     ''' </summary>
     <Fact>
@@ -129,9 +129,9 @@ Public Class ChartCommandTests
                        For Each tool As Nevron.UI.WinForm.Controls.NCommand In {main.cmdTrend, main.cmdRect, main.cmdFib}
                            tool.PerformClick()
                            Assert.False(main.cmdDelete.Enabled)
-                           Drag(chart, New Point(40, y), New Point(x.Width \ 2, y + 40))
+                           Drag(chart, New Point(40, y), New Point(40, y))
                            Assert.False(main.cmdDelete.Enabled)
-                           Drag(chart, New Point(5, 5), New Point(5, 5))
+                           Drag(chart, New Point(x.Width \ 2, y + 40), New Point(x.Width \ 2, y + 40))
                            Assert.True(main.cmdDelete.Enabled)
                        Next
                        Assert.Equal(lines + 2, x.GetObjectCount(ObjectType.objLine))
@@ -159,8 +159,8 @@ Public Class ChartCommandTests
                        Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                        Dim y As Integer = x.Height \ 3
                        main.cmdTrend.PerformClick()
-                       Drag(chart, New Point(40, y), New Point(x.Width \ 2, y))
-                       Drag(chart, New Point(5, 5), New Point(5, 5))
+                       Drag(chart, New Point(40, y), New Point(40, y))
+                       Drag(chart, New Point(x.Width \ 2, y), New Point(x.Width \ 2, y))
                        Drag(chart, New Point(x.Width \ 4, y), New Point(x.Width \ 4, y))
                        Dim key As String = x.SelectedKey
                        Assert.StartsWith("lsTrendLine", key)

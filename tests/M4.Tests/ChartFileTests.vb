@@ -50,6 +50,21 @@ Public Class ChartFileTests
     End Sub
 
     ''' <summary>
+    ''' Print opens the print dialog of the chart. Under Mono with no printer installed, OK fails
+    ''' ("No printers are installed"), so the dialog is cancelled here.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintOpensThePrintDialog()
+        UseLocalDataServer()
+        Ui.Run(Sub()
+                   Using main As New frmMain
+                       OpenChart(main)
+                       Assert.Equal({"Print"}, Answering(Sub() main.cmdPrintChart.PerformClick(), Click("Cancel")))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Export writes the bars to a new sheet named by the chart's title; import asks for the range
     ''' of that sheet and opens a chart of it. Bars in the hour after midnight come back at noon.
     ''' </summary>

@@ -60,8 +60,9 @@ Partial Public Class ctlWelvarix
     End Function
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' The reconnect check is skipped while LastTickTime's short date reads 1/1/1900.
-        If LastTickTime.ToShortDateString <> "1/1/1900" Then
+        ' The reconnect check is skipped while LastTickTime's short date reads 1/1/1900, and without
+        ' the TIC Data Server client (the Barchart feed has none).
+        If m_ctlData.m_Client IsNot Nothing AndAlso LastTickTime.ToShortDateString <> "1/1/1900" Then
             Dim difference As TimeSpan = Now - LastTickTime
             Dim totalSeconds As Integer = difference.Seconds
             If totalSeconds > MARGIN_HEIGHT Then

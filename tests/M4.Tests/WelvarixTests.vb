@@ -1,0 +1,183 @@
+Imports System.Drawing
+Imports M4
+
+''' <summary>
+''' The Welvarix document of the main window: the relative strength monitor fed by the data server
+''' stand-in, the trade planner and the position sizer.
+''' </summary>
+Public Class WelvarixTests
+
+    Private Shared Sub WithWelvarix(ByVal body As Action(Of frmMain, ctlWelvarix))
+        UseLocalDataServer()
+        Ui.Run(Sub()
+                   frmMain.SkipStartupCharts = True
+                   Try
+                       Using main As New frmMain
+                           main.Show()
+                           Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
+                           main.mnuWelvarix.PerformClick()
+                           body(main, main.m_ctlWelvarix)
+                       End Using
+                   Finally
+                       frmMain.SkipStartupCharts = False
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Types the text key by key; the box keeps the keys its KeyPress handlers let through.
+    ''' </summary>
+    Private Shared Sub Type(ByVal box As TextBox, ByVal text As String)
+        For Each ch As Char In text
+            Dim e As New KeyPressEventArgs(ch)
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, New Object() {e})
+            If Not e.Handled Then box.Text &= ch
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The values of the bars of a chart, by their x label, from its image map.
+    ''' </summary>
+    Private Shared Function BarValues(ByVal viewer As ChartDirector.WinChartViewer) As Dictionary(Of String, String)
+        Return System.Text.RegularExpressions.Regex.Matches(viewer.ImageMap, "Point ""([^""]+)"" Value: ([-0-9.]+)").Cast(Of System.Text.RegularExpressions.Match)().ToDictionary(Function(m) m.Groups(1).Value, Function(m) m.Groups(2).Value)
+    End Function
+
+    ''' <summary>
+    ''' At each tick (here every second, set on the settings of the first tab) the strengths of the
+    ''' quotes fill the boxes, zone alerts and charts; the history chart follows once two currencies
+    ''' are chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTimerFillsTheStrengthsZoneAlertsAndChartsFromTheQuotes()
+        Dim threshold As Integer = ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS
+        ' A currency staying in a zone gets its alert at the next tick.
+        ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = 0
+        Try
+            WithWelvarix(Sub(main, w)
+                             w.tcWelvarix.SelectedTab = w.tabPageRelativeStrengths
+                             w.txtTimerInterval.Text = "1"
+                             w.cmdApply.PerformClick()
+                             Assert.Equal(1000, w.Timer1.Interval)
+                             Assert.True(WaitFor(Function() ModuleUtils.oPointData.CurrentNumberOfPoints >= 5, 30))
+
+                             Dim tick As clsAllDataInOneTick = ModuleUtils.oPointData.CurrentPointInTime
+                             Assert.Equal(Format(tick.TimeTickOccurred, "HH:mm:ss"), w.txtLastUpdated.Text)
+                             Dim boxes As New Dictionary(Of String, TextBox) From {{"USD", w.txtUSD}, {"EUR", w.txtEUR}, {"GBP", w.txtGBP}, {"CHF", w.txtCHF}, {"CAD", w.txtCAD}, {"AUD", w.txtAUD}, {"JPY", w.txtJPy}, {"NZD", w.txtNZD}, {"XAU", w.txtXAU}, {"XAG", w.txtXAG}}
+                             Dim zones As New Dictionary(Of String, Label) From {{"USD", w.lblUSDZone}, {"EUR", w.lblEURZone}, {"GBP", w.lblGBPZone}, {"CHF", w.lblCHFZone}, {"CAD", w.lblCADZone}, {"AUD", w.lblAUDZone}, {"JPY", w.lblJPYZone}, {"NZD", w.lblNZDZone}, {"XAU", w.lblXAUZone}, {"XAG", w.lblXAGZone}}
+                             For Each cur As String In boxes.Keys
+                                 Dim rs As Double = ModuleUtils.oPointData.getLatestRS(cur)
+                                 Assert.InRange(rs, 0, 10)
+                                 Assert.Equal(Format(rs, "0.00"), boxes(cur).Text)
+                                 Assert.Equal(ModuleUtils.DetermineBackGroundColor(rs), boxes(cur).BackColor)
+                                 Dim history As clsStrengthHistory = ModuleUtils.oPointData.determineStrengthHistoryForCurrency(cur)
+                                 Assert.Equal(If(history.ZoneAlert, history.ZoneRange, ""), zones(cur).Text)
+                             Next
+                             Assert.Contains(zones.Values, Function(l) l.Text = "HIGH" OrElse l.Text = "LOW")
+
+                             Assert.NotNull(w.WinChartRelativeStrength.Chart)
+                             Assert.NotNull(w.chartStrength.Chart)
+                             Dim ranges As New clsPipRanges
+                             ranges.addCurrencyPairToList(tick, "^EURUSD")
+                             Assert.Equal(ranges.PipRanges(0).ToString(Globalization.CultureInfo.InvariantCulture), BarValues(w.chartPipRange)("^EURUSD"))
+
+                             Assert.Null(w.chartHistory.Chart)
+                             w.cboTopCurrency.SelectedIndex = w.cboTopCurrency.Items.IndexOf("EUR")
+                             w.cboBottomCurrency.SelectedIndex = w.cboBottomCurrency.Items.IndexOf("USD")
+                             Assert.NotNull(w.chartHistory.Chart)
+                             Assert.Equal(ModuleUtils.oPointData.CurrentNumberOfPoints, System.Text.RegularExpressions.Regex.Matches(w.chartHistory.ImageMap, "<area").Count)
+                         End Sub)
+        Finally
+            ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = threshold
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A currency is alerted once it has stayed above 7 (HIGH) or below 2 (LOW) for longer than the
+    ''' threshold; a neutral value or a jump to the other zone starts again.
+    ''' </summary>
+    <Fact>
+    Public Sub AZoneAlertNeedsTheCurrencyToStayInItsZoneForTheThreshold()
+        Dim threshold As Integer = ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS
+        ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = 1
+        Try
+            Dim h As New clsStrengthHistory("EUR")
+            h.DetermineRSZoneStatus(7.5)
+            h.DetermineRSZoneStatus(8)
+            Assert.False(h.ZoneAlert)
+            Threading.Thread.Sleep(2100)
+            h.DetermineRSZoneStatus(9)
+            Assert.True(h.ZoneAlert)
+            Assert.Equal("HIGH", h.ZoneRange)
+            h.DetermineRSZoneStatus(1)
+            Assert.False(h.ZoneAlert)
+            Assert.Equal("LOW", h.ZoneRange)
+            Threading.Thread.Sleep(2100)
+            h.DetermineRSZoneStatus(7)
+            Assert.False(h.ZoneAlert)
+            Assert.Equal("", h.ZoneRange)
+        Finally
+            ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = threshold
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The trade planner refuses letters, plans nothing while a field is missing, and plans 52 weeks
+    ''' that compound the weekly goal (5% of 1000, at $10 a pip).
+    ''' </summary>
+    <Fact>
+    Public Sub TheTradePlannerRefusesLettersAndCompoundsTheWeeklyGoal()
+        WithWelvarix(Sub(main, w)
+                         w.tcWelvarix.SelectedTab = w.TabPageTradePlanner
+                         Type(w.txtStartingAccountBalance, "1000")
+                         Type(w.txtWeeklyProfitGoal, "5x")
+                         Type(w.txtTradesPerDay, "2.a")
+                         Type(w.txtPipsPerTrade, "1o0")
+                         Assert.Equal({"5", "2", "10"}, {w.txtWeeklyProfitGoal.Text, w.txtTradesPerDay.Text, w.txtPipsPerTrade.Text})
+                         Assert.Equal("20.0", w.txtProfitPerDay.Text)
+
+                         ' Without a trade size there is no plan.
+                         Assert.Equal(0, w.dgvWeeklyChart.Rows.Count)
+
+                         Type(w.txtTradeSize, "1")
+                         Assert.Equal(52, w.dgvWeeklyChart.Rows.Count)
+                         Dim row0 As DataGridViewRow = w.dgvWeeklyChart.Rows(0)
+                         Assert.Equal({1000.0, 50.0, 5.0, 10.0, 1.0}, {row0.Cells("colAccountBalance").Value, row0.Cells("colGoalPerWeek").Value, row0.Cells("colPipsPerWeek").Value, row0.Cells("colGoalPerDay").Value, row0.Cells("colPipsPerDay").Value}.Select(Function(v) CDbl(v)))
+                         Assert.Equal(1050.0, CDbl(w.dgvWeeklyChart.Rows(1).Cells("colAccountBalance").Value))
+                         Assert.Equal(52.5, CDbl(w.dgvWeeklyChart.Rows(1).Cells("colGoalPerWeek").Value))
+                     End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The position sizer takes the pip value of the chosen pair from the quotes, refuses letters
+    ''' and an entry step beyond the stop loss, and splits the loss allowed over the entries.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePositionSizerSplitsTheAllowedLossOverTheEntries()
+        WithWelvarix(Sub(main, w)
+                         w.tcWelvarix.SelectedTab = w.TabPagePositionSizer
+                         Assert.True(WaitFor(Function() main.m_ctlData.m_Client.GetBid("^EURUSD") > 0))
+                         w.cbCurrencyPair.SelectedIndex = w.cbCurrencyPair.Items.IndexOf("^EURUSD")
+                         Dim pip As Double = Double.Parse(w.txtPipSize.Text)
+                         Assert.True(pip > 0)
+                         Type(w.txtAccountSize, "10k000")
+                         Type(w.txtPercentageOfAccount, "2")
+                         Assert.Equal("10000", w.txtAccountSize.Text)
+                         Assert.Equal("200.00", w.txtPercentOfAccountInDollars.Text)
+                         Type(w.txtMaximumStopLoss, "20")
+                         Type(w.txtScaleInRelativeSizes, "1;,1")
+                         Assert.Equal("1,1", w.txtScaleInRelativeSizes.Text)
+
+                         w.txtEntrySteps.Text = "30"
+                         Assert.Single(CloseDialogs(Sub() w.btnCalculatePositionSize.PerformClick()), Function(s) s.StartsWith("Error calculating:"))
+                         Assert.Equal(0, w.lbPositionSizes.Items.Count)
+
+                         w.txtEntrySteps.Text = "10"
+                         Assert.Empty(CloseDialogs(Sub() w.btnCalculatePositionSize.PerformClick()))
+                         ' 200 $ over 1 lot unit at 20 pips and 1 at 10 pips: 200 * 100 / pip / 30 hundredths each.
+                         Dim lots As Double = Math.Floor(Math.Round(200 * 100 / pip / 30, 2)) / 100
+                         Assert.StartsWith("Entry - 1" & vbTab & Format(lots, "#0.00") & " Lots" & vbTab & "20 Pip Stop", w.lbPositionSizes.Items(0).Text)
+                         Assert.StartsWith("Entry - 2" & vbTab & Format(lots, "#0.00") & " Lots" & vbTab & "10 Pip Stop", w.lbPositionSizes.Items(1).Text)
+                     End Sub)
+    End Sub
+
+End Class
