@@ -700,11 +700,11 @@ Public Class clsMatrix
     End Sub
 
     ''' <summary>
-    ''' Point size per symbol. The match is exact and includes the caret, so a symbol without "^"
-    ''' always gets 0.0001.
+    ''' Point size per symbol, with or without the feed's "^" (FXDB charts name the pair without
+    ''' it); other symbols get 0.0001.
     ''' </summary>
     Private Function GetPoint() As Double
-        Select Case Symbol
+        Select Case "^" & Symbol.TrimStart("^"c)
             Case "^USDJPY"
                 Return 0.001
             Case "^EURJPY"

@@ -44,6 +44,12 @@ Public Class ctlData
         End Get
     End Property
     Private m_UnavailablePairs As clsTrackUnavailableCurrencyPairs
+    ''' <summary>
+    ''' When each symbol was subscribed, until its first quote; one still without a quote after
+    ''' QUOTE_TIMEOUT_SECONDS is reported unavailable.
+    ''' </summary>
+    Private m_SubscribedAt As New Dictionary(Of String, Date)(StringComparer.InvariantCultureIgnoreCase)
+    Private Const QUOTE_TIMEOUT_SECONDS As Integer = 15
     Private WithEvents tmrQuotes As New Timer With {.Interval = 500}
 
     Public Sub New(ByVal fMain As frmMain)
@@ -205,6 +211,7 @@ Public Class ctlData
                 If Not m_Subscribed.Contains(sym) Then
                     If m_Client IsNot Nothing Then m_Client.Subscribe(sym)
                     m_Subscribed.Add(sym)
+                    m_SubscribedAt(sym) = Date.Now
                 End If
             Next
             ' Barchart takes the whole list of symbols at once.
@@ -249,12 +256,17 @@ Public Class ctlData
         For Each sym As String In symbols
             Dim t As Date = If(m_Client Is Nothing, LatestTime(sym), m_Client.GetTime(sym))
             Dim last As Date
+            If t = Date.MinValue AndAlso m_SubscribedAt.TryGetValue(sym, last) AndAlso (Date.Now - last).TotalSeconds > QUOTE_TIMEOUT_SECONDS Then
+                m_SubscribedAt.Remove(sym)
+                m_UnavailablePairs.ReportPairIsUnavailable(sym)
+            End If
             If t = Date.MinValue OrElse (m_QuoteTimes.TryGetValue(sym, last) AndAlso last = t) Then Continue For
             m_QuoteTimes(sym) = t
             Dim bid As Double = If(m_Client Is Nothing, GetLatestItem(sym, "bid"), m_Client.GetBid(sym))
             SyncLock m_latestPrices
                 If m_Client IsNot Nothing Then m_latestPrices(sym) = New LatestPrice With {.Price = bid, .Bid = bid, .Ask = m_Client.GetAsk(sym), .High = m_Client.GetHigh(sym), .Low = m_Client.GetLow(sym)}
             End SyncLock
+            m_SubscribedAt.Remove(sym)
             m_UnavailablePairs.ReportPairIsAvailable(sym)
 
             Dim watches As List(Of Watch)
@@ -275,6 +287,25 @@ Public Class ctlData
                 w.Subscriber.PriceUpdate(sym, t, bid, 0)
             Next
         Next
+        If m_UnavailablePairs.AreThereNewPairErrors() Then ShowUnavailablePairs()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the pairs that became unavailable and the currencies whose strength goes with them:
+    ''' OK leaves those currencies out of the Welvarix monitor, Cancel stops its graphing.
+    ''' </summary>
+    Private Sub ShowUnavailablePairs()
+        tmrQuotes.Stop()
+        Using f As New frmErrorCurrencies
+            Dim currencies() As String = m_UnavailablePairs.GetNewCurrencyErrors().Where(Function(c) Not String.IsNullOrEmpty(c)).ToArray()
+            f.lstCurrencyPairs.Items.AddRange(m_UnavailablePairs.GetNewErrorPairs().Where(Function(p) Not String.IsNullOrEmpty(p)).ToArray())
+            f.lstCurrencies.Items.AddRange(currencies)
+            m_UnavailablePairs.ResetNewErrors()
+            Dim result As DialogResult = f.ShowDialog(m_frmMain)
+            If m_frmMain.m_ctlWelvarix IsNot Nothing AndAlso result = DialogResult.OK Then Array.ForEach(currencies, AddressOf m_frmMain.m_ctlWelvarix.DisableFieldsForUnavailableCurrency)
+            If m_frmMain.m_ctlWelvarix IsNot Nothing AndAlso result = DialogResult.Cancel Then m_frmMain.m_ctlWelvarix.UnInitControls()
+        End Using
+        tmrQuotes.Start()
     End Sub
 #End Region
 

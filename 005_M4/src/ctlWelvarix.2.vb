@@ -44,7 +44,7 @@ Partial Public Class ctlWelvarix
     ''' <summary>
     ''' The match is case-sensitive, and any code not listed is ignored with no change.
     ''' </summary>
-    Private Sub DisableFieldsForUnavailableCurrency(ByVal strCurrency As String)
+    Friend Sub DisableFieldsForUnavailableCurrency(ByVal strCurrency As String)
 
         Select Case strCurrency
             Case "AUD"

@@ -37,8 +37,8 @@ Public Class frmChartColors
             If seriesNames(I) <> String.Empty Then
                 ' The classic chart takes series colors as OLE color integers.
                 currentChart.StockChartX1.SeriesColor(CStr(seriesNames(I))) = System.Drawing.ColorTranslator.ToOle(CType(seriesColors(I), System.Drawing.Color))
-                currentChart.StockChartX1.UpColor = CType(seriesColors(I), System.Drawing.Color)
-                currentChart.StockChartX1.DownColor = CType(seriesColors(I + 1), System.Drawing.Color)
+                currentChart.StockChartX1.UpColor = CType(seriesColors(seriesNames.Count - 2), System.Drawing.Color)
+                currentChart.StockChartX1.DownColor = CType(seriesColors(seriesNames.Count - 1), System.Drawing.Color)
                 Me.Close()
             End If
         Next

@@ -1026,8 +1026,12 @@ Public Class AxStockChartX
         Next
     End Sub
 
+    ''' <summary>Pixel row of a value, kept within what the graphics library draws (lines to far-off prices).</summary>
     Private Function Y(ByVal panel As Integer, ByVal value As Double) As Single
-        Return GetYPixel(panel, value)
+        Dim min, max As Double
+        GetScale(panel, min, max)
+        Dim pixel As Double = PanelY1(panel) + (max - value) / (max - min) * (PanelY2(panel) - PanelY1(panel))
+        Return CSng(Math.Max(-30000, Math.Min(30000, pixel)))
     End Function
 
     ''' <summary>Open/high/low/close series of one name as candles or bars; others as volume bars, markers or lines.</summary>

@@ -9,6 +9,7 @@ Imports M4.DataServer.Interface
 Public Class BarchartTests
 
     Private Shared ReadOnly DdfServerExe As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "ddfplus", "Server", "bin", "Debug", "net48", "DdfServer.exe"))
+
     ''' <summary>
     ''' Starts the ddfplus stand-in unless one already listens on 127.0.0.1:8740; the process started,
     ''' or Nothing.

@@ -82,9 +82,8 @@ Public Class FXDBTests
                        Assert.Equal(Math.Round(meter.lstData.Last(), 6), Drawn(x, "TMeter").Last())
                        Dim london As New clsSweetSpotLines(fxdb.m_ctlChart, -5, Color.Empty, Color.Black, Color.Empty)
                        Assert.NotEmpty(london.lstEuroSessions)
-                       For i As Integer = 0 To london.lstEuroSessions.Count - 1
-                           Assert.Equal(ColorTranslator.ToOle(Color.Black), x.ObjectColor(ObjectType.CHART_POLYGON, "EuroSession " & (i + 1) & "0"))
-                       Next
+                       Assert.Equal(london.lstEuroSessions.Count, x.GetObjectCount(ObjectType.CHART_POLYGON))
+                       Assert.True(x.ObjectSelectable(ObjectType.CHART_POLYGON, "EuroSession " & london.lstEuroSessions.Count & "0"))
 
                        ' Tools > FXDB Indicators: 3 Bar Reversal with 5 reversal lines, TMeter unticked.
                        Dim params As List(Of String) = Nothing

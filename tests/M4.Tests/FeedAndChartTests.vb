@@ -50,8 +50,9 @@ Public Class FeedAndChartTests
                        server = StartDataServer("127.0.0.9")
                        Dim back As Date = Date.Now
                        Assert.True(WaitFor(Function() main.m_ctlData.m_Client.GetTime("^EURUSD") > back, 60))
+                       Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
                        Assert.Equal(2, Messages(main).Where(Function(m) m.StartsWith("Authorized with ID")).Count())
-                       Assert.DoesNotContain(Messages(main), Function(m) m.Contains("Already subscribed"))
+                       Assert.DoesNotContain(Messages(main), Function(m) m.StartsWith("Subscription for"))
                    End Using
                End Sub)
         If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()

@@ -79,7 +79,9 @@ Public Module Ui
         Catch ex As Net.Sockets.SocketException
         End Try
         m_DataServer = Process.Start(New ProcessStartInfo("mono", """" & DataServerExe & """ 127.0.0.1 1002") With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not m_DataServer.HasExited Then m_DataServer.Kill()
+        Dim endServer As EventHandler = Sub() If Not m_DataServer.HasExited Then m_DataServer.Kill()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, endServer
+        AddHandler AppDomain.CurrentDomain.DomainUnload, endServer
         Thread.Sleep(1500)
     End Sub
 End Module

@@ -92,6 +92,103 @@ Public Class WelvarixTests
     End Sub
 
     ''' <summary>
+    ''' A pair the data server has no quotes for (here a server stand-in on 127.0.0.2 without
+    ''' NZDCHF) is reported: the dialog lists it with the currencies whose strength needs it, and OK
+    ''' leaves those currencies out of the monitor.
+    ''' </summary>
+    <Fact>
+    Public Sub APairWithoutQuotesIsReportedAndItsCurrenciesLeftOut()
+        UseLocalDataServer()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "DataServerWithoutNZDCHF")
+        IO.Directory.CreateDirectory(folder)
+        For Each file As String In IO.Directory.GetFiles(IO.Path.GetDirectoryName(DataServerExe))
+            IO.File.Copy(file, IO.Path.Combine(folder, IO.Path.GetFileName(file)), True)
+        Next
+        Dim prices As String = IO.Path.Combine(folder, "prices.csv")
+        IO.File.WriteAllLines(prices, IO.File.ReadAllLines(prices).Where(Function(l) Not l.StartsWith("NZDCHF,")))
+        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(folder, "DataServer.exe") & """ 127.0.0.2 1002") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(1500)
+        frmMain.SaveM4Setting("HistoryServerAddress", "127.0.0.2")
+        Try
+            Ui.Run(Sub()
+                       frmMain.SkipStartupCharts = True
+                       Try
+                           Using main As New frmMain
+                               main.Show()
+                               Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
+                               Dim w As ctlWelvarix = main.m_ctlWelvarix
+                               Dim pairs() As String = Nothing, currencies() As String = Nothing
+                               Dim seen As List(Of String) = Answering(Sub() WaitFor(Function() pairs IsNot Nothing, 40),
+                                   Sub(f)
+                                       Dim dialog As frmErrorCurrencies = CType(f, frmErrorCurrencies)
+                                       pairs = dialog.lstCurrencyPairs.Items.Cast(Of Nevron.UI.WinForm.Controls.NListBoxItem)().Select(Function(i) i.Text).ToArray()
+                                       currencies = dialog.lstCurrencies.Items.Cast(Of Nevron.UI.WinForm.Controls.NListBoxItem)().Select(Function(i) i.Text).ToArray()
+                                       Click("OK")(f)
+                                   End Sub)
+                               Assert.Equal({"Error Retrieving Currencies"}, seen)
+                               Assert.Equal({"^NZDCHF"}, pairs)
+                               Assert.Equal({"CHF", "NZD"}, currencies)
+                               Assert.False(w.cbCHF.Enabled OrElse w.cbCHF.Checked OrElse w.cbNZD.Enabled OrElse w.cbNZD.Checked)
+                               Assert.True(w.cbUSD.Enabled AndAlso w.cbUSD.Checked)
+                               Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(1).Text = "Data Server: ^NZDCHF is not available"), 5))
+                               Assert.True(w.Timer1.Enabled)
+                           End Using
+                       Finally
+                           frmMain.SkipStartupCharts = False
+                       End Try
+                   End Sub)
+        Finally
+            frmMain.SaveM4Setting("HistoryServerAddress", "127.0.0.1")
+            server.Kill()
+            server.WaitForExit()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With the terminal stand-in running, a watch for a pair that cannot be traded (USD/EUR)
+    ''' offers the supported pairs of either currency; the one chosen (EUR/USD) is watched instead.
+    ''' </summary>
+    <Fact>
+    Public Sub AnInvalidPairOffersTheValidPairsOfItsCurrencies()
+        Dim terminalExe As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "MetaTrader", "bin", "Debug", "net48", "MetaTrader.exe"))
+        Dim mt4 As Process = Process.Start(New ProcessStartInfo("mono", """" & terminalExe & """ 55555") With {.UseShellExecute = False})
+        Dim mt4Path As String = frmMain.GetM4Setting("MT4Path", "")
+        frmMain.SaveM4Setting("MT4Path", IO.Path.GetTempPath())
+        Try
+            Threading.Thread.Sleep(3000)
+            IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Mt4Order.xml"))
+            WithWelvarix(Sub(main, w)
+                             w.tcWelvarix.SelectedTab = w.TabPageTrading
+                             Assert.True(w.pnlTradingControls.Visible)
+                             Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
+                             w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("USD")
+                             w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("EUR")
+                             w.txtTradingHigh.Text = "8"
+                             w.txtTradingLow.Text = "2"
+                             w.txtTradingMaxSpread.Text = "5"
+                             w.txtTradingPips.Text = "3"
+                             w.txtTradingVolume.Text = "0.5"
+                             Dim offered() As String = Nothing
+                             Dim seen As List(Of String) = Answering(Sub() w.btnTradingSaveSettings.PerformClick(),
+                                 Sub(f)
+                                     Dim dialog As frmValidCurrencyPairs = CType(f, frmValidCurrencyPairs)
+                                     offered = dialog.cmbValidCurrencies.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                                     dialog.cmbValidCurrencies.SelectedIndex = Array.IndexOf(offered, "EURUSD")
+                                     dialog.btnUseCurrency.PerformClick()
+                                 End Sub)
+                             Assert.Equal({"Valid Currency Pairs"}, seen)
+                             Assert.Equal(Constants.WELVARIX_CURRENCIES.Select(Function(p) p.TrimStart("^"c)).Where(Function(p) p.Contains("USD") OrElse p.Contains("EUR")).ToArray(), offered)
+                             Assert.Equal({"EUR", "USD"}, {w.cboTradingCurrency1.Text, w.cboTradingCurrency2.Text})
+                             Assert.Equal("EURUSD", main.dsWelvarix.AutoTrading.Single().Symbol)
+                         End Sub)
+        Finally
+            frmMain.SaveM4Setting("MT4Path", mt4Path)
+            mt4.Kill()
+            mt4.WaitForExit()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A currency is alerted once it has stayed above 7 (HIGH) or below 2 (LOW) for longer than the
     ''' threshold; a neutral value or a jump to the other zone starts again.
     ''' </summary>
