@@ -30,6 +30,8 @@ Public Class StartupTests
                        End Using
                    Finally
                        frmMain.SkipStartupCharts = False
+                       ' The program's handler would show its exception window in later tests.
+                       RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Global.M4.My.MyApplication.AppDomainUnhandledExceptionHandler
                    End Try
                End Sub)
     End Sub
