@@ -16,6 +16,8 @@ Public Class ChartFileTests
         Ui.Run(Sub()
                    Using main As New frmMain
                        Dim chart As ctlChart = OpenChart(main)
+                       ' Live ticks are held back while editing, so the chart keeps the bars it saved.
+                       chart.SetEditing(True)
                        Dim file As String = NewFile(".icx")
                        Assert.Equal({"Save"}, Answering(Sub() main.mnuFileSaveChart.PerformClick(), FileName(file)))
                        Assert.Equal({"Open"}, Answering(Sub() main.mnuFileLoadChart.PerformClick(), FileName(file)))

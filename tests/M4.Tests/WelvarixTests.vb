@@ -115,7 +115,7 @@ Public Class WelvarixTests
                        Try
                            Using main As New frmMain
                                main.Show()
-                               Assert.True(WaitFor(Function() main.m_ctlData.FeedReady))
+                               Assert.True(WaitFor(Function() main.m_ctlData.FeedReady), "feed")
                                Dim w As ctlWelvarix = main.m_ctlWelvarix
                                Dim pairs() As String = Nothing, currencies() As String = Nothing
                                Dim seen As List(Of String) = Answering(Sub() WaitFor(Function() pairs IsNot Nothing, 40),
@@ -129,9 +129,9 @@ Public Class WelvarixTests
                                Assert.Equal({"^NZDCHF"}, pairs)
                                Assert.Equal({"CHF", "NZD"}, currencies)
                                Assert.False(w.cbCHF.Enabled OrElse w.cbCHF.Checked OrElse w.cbNZD.Enabled OrElse w.cbNZD.Checked)
-                               Assert.True(w.cbUSD.Enabled AndAlso w.cbUSD.Checked)
-                               Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(1).Text = "Data Server: ^NZDCHF is not available"), 5))
-                               Assert.True(w.Timer1.Enabled)
+                               Assert.True(w.cbUSD.Enabled AndAlso w.cbUSD.Checked, "usd " & w.cbUSD.Enabled & w.cbUSD.Checked)
+                               Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(1).Text = "Data Server: ^NZDCHF is not available"), 5), String.Join("|", main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text)))
+                               Assert.True(w.Timer1.Enabled, "timer")
                            End Using
                        Finally
                            frmMain.SkipStartupCharts = False
