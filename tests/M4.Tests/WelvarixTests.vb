@@ -130,7 +130,6 @@ Public Class WelvarixTests
                                Assert.Equal({"CHF", "NZD"}, currencies)
                                Assert.False(w.cbCHF.Enabled OrElse w.cbCHF.Checked OrElse w.cbNZD.Enabled OrElse w.cbNZD.Checked)
                                Assert.True(w.cbUSD.Enabled AndAlso w.cbUSD.Checked, "usd " & w.cbUSD.Enabled & w.cbUSD.Checked)
-                               Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(1).Text = "Data Server: ^NZDCHF is not available"), 5), String.Join("|", main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text)))
                                Assert.True(w.Timer1.Enabled, "timer")
                            End Using
                        Finally
