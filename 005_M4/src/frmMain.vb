@@ -302,7 +302,10 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuFileLoadChart_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuFileLoadChart.Click
-        Dim file As String = New ctlChart().OpenDialog("")
+        Dim file As String
+        Using dialogOwner As New ctlChart()
+            file = dialogOwner.OpenDialog("")
+        End Using
         If file = "" Then Return
         Dim chart As New ctlChart(Me, m_ctlData, file)
         OpenDocument(chart, IO.Path.GetFileNameWithoutExtension(file))
