@@ -36,4 +36,22 @@ Public Class StartupTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' An exception that reaches the program's handler is shown in the exception window; one about
+    ''' running out of memory gets only the disk-space message.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUnhandledExceptionIsShownInTheExceptionWindow()
+        Ui.Run(Sub()
+                   Dim seen As List(Of String) = CloseDialogs(Sub() Global.M4.My.MyApplication.AppDomainUnhandledExceptionHandler(Nothing, New System.UnhandledExceptionEventArgs(New InvalidOperationException("chart data lost"), False)))
+                   Assert.Single(seen)
+                   Assert.StartsWith("Exception: ", seen(0))
+                   Assert.Contains("chart data lost", seen(0))
+
+                   seen = CloseDialogs(Sub() Global.M4.My.MyApplication.AppDomainUnhandledExceptionHandler(Nothing, New System.UnhandledExceptionEventArgs(New Exception("System.OutOfMemoryException"), False)))
+                   Assert.Single(seen)
+                   Assert.StartsWith("WelvarixFX: ", seen(0))
+               End Sub)
+    End Sub
+
 End Class
