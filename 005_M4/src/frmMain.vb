@@ -455,8 +455,11 @@ Public Class frmMain
 
     Private Shared ReadOnly TimeFrames() As String = {"M1", "M5", "M15", "M30", "H1", "H4", "D1", "W1", "MN"}
 
-    Private Function TimeFrameCommand(ByVal name As String) As NCommand
-        Return New NCommand() {cmdM1, cmdM5, cmdM15, cmdM30, cmdH1, cmdH4, cmdD1, cmdW1, cmdMN}(Array.IndexOf(TimeFrames, name))
+    ''' <summary>
+    ''' The time frame buttons, in the order of TimeFrames.
+    ''' </summary>
+    Private Function TimeFrameCommands() As NCommand()
+        Return New NCommand() {cmdM1, cmdM5, cmdM15, cmdM30, cmdH1, cmdH4, cmdD1, cmdW1, cmdMN}
     End Function
 
     Private Shared Function TimeFrameName(ByVal per As Periodicity, ByVal interval As Integer) As String
@@ -476,7 +479,7 @@ Public Class frmMain
     ''' </summary>
     Public Sub UpdateTimeFramesToolBar(ByVal timeFrame As String)
         For Each name As String In TimeFrames
-            TimeFrameCommand(name).Checked = (name = timeFrame)
+            TimeFrameCommands()(Array.IndexOf(TimeFrames, name)).Checked = (name = timeFrame)
         Next
     End Sub
 
@@ -486,7 +489,7 @@ Public Class frmMain
     Private Sub TimeFrame_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles cmdM1.Click, cmdM5.Click, cmdM15.Click, cmdM30.Click, cmdH1.Click, cmdH4.Click, cmdD1.Click, cmdW1.Click, cmdMN.Click
         Dim chart As ctlChart = ActiveChart()
         If chart Is Nothing OrElse chart.m_ctlFXDB IsNot Nothing Then Return
-        Dim name As String = TimeFrames(Array.IndexOf(New NCommand() {cmdM1, cmdM5, cmdM15, cmdM30, cmdH1, cmdH4, cmdD1, cmdW1, cmdMN}, sender))
+        Dim name As String = TimeFrames(Array.IndexOf(TimeFrameCommands(), sender))
         Dim cs As ChartSelection = chart.GetChartSelection()
         Select Case name(0)
             Case "M"c : cs.Periodicity = If(name = "MN", Periodicity.Monthly, Periodicity.Minutely)
