@@ -16,9 +16,11 @@ Public Structure ChartSelection
     End Function
 
     ''' <summary>
-    ''' Bars of interval units between the dates, e.g. 2 hours of 5 minute bars gives 24.
+    ''' Bars of interval units between the dates, e.g. 2 hours of 5 minute bars gives 24; monthly
+    ''' bars count the calendar months.
     ''' </summary>
     Public Shared Function GetBarsCountS(ByVal per As Periodicity, ByVal startDate As Date, ByVal endDate As Date, ByVal interval As Integer) As Integer
+        If per = Periodicity.Monthly Then Return CInt(((endDate.Year - startDate.Year) * 12 + endDate.Month - startDate.Month) / interval)
         Return xDataServerClient.GetBarCountByDateInterval(per, interval, startDate, endDate)
     End Function
 End Structure

@@ -66,12 +66,23 @@ Public Class ctlData
     Public Sub StartFeed()
         If frmMain.m_Datafeed = Constants.DATAFEED_DS Then
             xDataServerClient.LoadSymbols()
-            m_Client = New xDataServerClient(Me)
-            Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_Client.ConnectToDSServer())
+            ConnectFeed()
         ElseIf frmMain.m_Datafeed = Constants.DATAFEED_BARCHART Then
             StartBarchartFeed()
         End If
         tmrQuotes.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Connects a new TIC Data Server client; the watched symbols are subscribed on it anew (a
+    ''' disconnected client keeps its list of subscriptions and would refuse them).
+    ''' </summary>
+    Public Sub ConnectFeed()
+        m_Client = New xDataServerClient(Me)
+        SyncLock m_Wanted
+            m_Subscribed.Clear()
+        End SyncLock
+        Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_Client.ConnectToDSServer())
     End Sub
 
 #Region "History"

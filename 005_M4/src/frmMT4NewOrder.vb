@@ -63,7 +63,7 @@ Public Class frmMT4NewOrder
 
 
         If orderOption <> "All" Then
-            myOrder.Operationtype = orderOption
+            myOrder.Operationtype = clsMT4OrderManagement.OperationTypeFromString(orderOption)
         Else
             fillType = orderOption
         End If

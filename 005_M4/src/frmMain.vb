@@ -101,6 +101,11 @@ Public Class frmMain
         Dim ds As New ChartSettingsDS
         ds.ReadXml(ChartSettingsFile)
         For Each row As ChartSettingsDS.ChartInfoRow In ds.ChartInfo
+            ' A chart opened from a file has no symbol: it reopens from its file.
+            If row.IsSymbolNull Then
+                If IO.File.Exists(row.FilePath) Then OpenDocument(New ctlChart(Me, m_ctlData, row.FilePath), IO.Path.GetFileNameWithoutExtension(row.FilePath))
+                Continue For
+            End If
             Dim cs As New ChartSelection With {.Symbol = row.Symbol, .Periodicity = CType(row.Periodicity, Periodicity), .Interval = row.Interval, .startDate = row.StartDate, .endDate = Date.Now}
             Dim chart As ctlChart = LoadChart(cs)
             If chart IsNot Nothing AndAlso IO.File.Exists(row.FilePath) Then chart.LoadAndUpdateChartFile(row.FilePath)
@@ -108,7 +113,8 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Saves each open chart and its selection, so the next start reopens them.
+    ''' Saves each open chart and its selection, so the next start reopens them; a chart opened
+    ''' from a file is saved under its title.
     ''' </summary>
     Private Sub SaveOpenCharts()
         Dim ds As New ChartSettingsDS
@@ -118,7 +124,7 @@ Public Class frmMain
             Dim chart As ctlChart = TryCast(doc.Client, ctlChart)
             If chart Is Nothing OrElse chart.StockChartX1.RecordCount < 3 Then Continue For
             Dim cs As ChartSelection = chart.GetChartSelection()
-            Dim file As String = IO.Path.Combine(folder, ds.ChartInfo.Count & ".icx")
+            Dim file As String = IO.Path.Combine(folder, If(cs.Symbol Is Nothing, doc.Text, CStr(ds.ChartInfo.Count)) & ".icx")
             chart.StockChartX1.SaveFile(file)
             ds.ChartInfo.AddChartInfoRow(cs.Symbol, CInt(cs.Periodicity), cs.Interval, cs.startDate, cs.endDate, file)
         Next
@@ -513,7 +519,7 @@ Public Class frmMain
     Private Sub mnuConnect_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuConnect.Click
         If m_ctlData.m_Client Is Nothing OrElse m_ctlData.m_Client.Connected Then Return
         m_Datafeed = Constants.DATAFEED_DS
-        Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_ctlData.m_Client.ConnectToDSServer())
+        m_ctlData.ConnectFeed()
     End Sub
 
     Private Sub mnuDisconnect_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuDisconnect.Click

@@ -574,10 +574,10 @@ Public Class xDataServerClient
       Dim ps As New ProtocolStructs.PingPS
       ps.Ping = New Ping
       ps.Ping.RequestTimeStamp = Ping.GetUtcTime
-      _dataServerClient.SendStruct(ps, AddressOf SendStructCB)
-
       _pingSent = True
       _pingReceived = False
+      _dataServerClient.SendStruct(ps, AddressOf SendStructCB)
+
       ' The next tick becomes the timeout check for this ping, not the next ping.
       _pingTimer.Interval = PingAnswerWaitTime
     ElseIf _pingReceived = False Then

@@ -31,6 +31,35 @@ Public Class ChartFileTests
     End Sub
 
     ''' <summary>
+    ''' The charts open at Exit, one of them opened from a file, open again at the next start.
+    ''' </summary>
+    <Fact>
+    Public Sub TheChartsOfTheLastSessionOpenAgainOneFromItsFile()
+        UseLocalDataServer()
+        Ui.Run(Sub()
+                   Dim file As String = NewFile(".icx")
+                   Dim settings As String = IO.Path.Combine(Application.StartupPath, "ChartSettings.xml")
+                   Try
+                       Using main As New frmMain
+                           OpenChart(main).SaveChart(file)
+                           Answering(Sub() main.mnuFileLoadChart.PerformClick(), FileName(file))
+                           Answering(Sub() main.mnuExit.PerformClick(), Click("No"), Click("No"))
+                       End Using
+                       Using main As New frmMain
+                           main.Show()
+                           Assert.True(WaitFor(Function() main.m_DockManager.DocumentManager.Documents.Length = 7, 40))
+                           Assert.Equal({"EURUSD 5 Min", IO.Path.GetFileNameWithoutExtension(file)}, main.m_DockManager.DocumentManager.Documents.Skip(5).Select(Function(d) d.Text).ToArray())
+                           Assert.True(CType(main.m_DockManager.DocumentManager.Documents(6).Client, ctlChart).StockChartX1.RecordCount > 100)
+                       End Using
+                   Finally
+                       IO.File.Delete(settings)
+                       IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Charts", IO.Path.GetFileName(file)))
+                       IO.File.Delete(file)
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' The image is written as a bitmap and turned into the PNG asked for; the bitmap goes.
     ''' </summary>
     <Fact>

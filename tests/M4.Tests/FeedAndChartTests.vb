@@ -59,8 +59,29 @@ Public Class FeedAndChartTests
     End Sub
 
     ''' <summary>
+    ''' Disconnect and Connect from the Trade menu: the client authorizes again and the chart's
+    ''' symbol ticks again, with no subscription refused.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterDisconnectAndConnectTheChartTicksAgain()
+        UseLocalDataServer()
+        Ui.Run(Sub()
+                   Using main As New frmMain
+                       OpenChart(main)
+                       main.mnuDisconnect.PerformClick()
+                       Assert.True(WaitFor(Function() Not main.m_ctlData.FeedReady))
+                       main.mnuConnect.PerformClick()
+                       Dim back As Date = Date.Now
+                       Assert.True(WaitFor(Function() main.m_ctlData.FeedReady AndAlso main.m_ctlData.m_Client.GetTime("EURUSD") > back))
+                       Assert.Equal(2, Messages(main).Where(Function(m) m.StartsWith("Authorized with ID")).Count())
+                       Assert.DoesNotContain(Messages(main), Function(m) m.StartsWith("Subscription for"))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' New Chart asks for the selection and opens its history; ticks move the last bar, and a time
-    ''' frame button reloads the chart in that time frame.
+    ''' frame button reloads the chart in that time frame (MN in calendar months).
     ''' </summary>
     <Fact>
     Public Sub NewChartOpensTheHistoryTicksMoveTheLastBarAndATimeFrameReloadsIt()
@@ -95,6 +116,10 @@ Public Class FeedAndChartTests
                        Assert.True(hourly.StockChartX1.RecordCount >= 100)
                        Assert.True(main.cmdH1.Checked)
                        Assert.DoesNotContain(main.m_DockManager.DocumentManager.Documents, Function(d) d.Client Is chart)
+
+                       main.cmdMN.PerformClick()
+                       Assert.Equal(Periodicity.Monthly, main.ActiveChart().GetChartSelection().Periodicity)
+                       Assert.True(main.cmdMN.Checked)
                    End Using
                End Sub)
         frmMain.SkipStartupCharts = False

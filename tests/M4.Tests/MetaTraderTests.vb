@@ -26,7 +26,10 @@ Public Class MetaTraderTests
     Private Shared Sub WithMain(ByVal terminal As Boolean, ByVal body As Action(Of frmMain))
         UseLocalDataServer()
         Dim datafeed As String = frmMain.GetM4Setting("Datafeed", Constants.DATAFEED_DS)
+        Dim mt4Path As String = frmMain.GetM4Setting("MT4Path", "")
         frmMain.SaveM4Setting("Datafeed", Constants.DATAFEED_DS)
+        ' With an MT4 folder kept, Welvarix's trading does not ask for one.
+        frmMain.SaveM4Setting("MT4Path", IO.Path.GetTempPath())
         Dim mt4 As Process = Nothing
         If terminal Then
             mt4 = Process.Start(New ProcessStartInfo("mono", """" & TerminalExe & """ 55555") With {.UseShellExecute = False})
@@ -52,6 +55,7 @@ Public Class MetaTraderTests
                    End Sub)
         Finally
             frmMain.SaveM4Setting("Datafeed", datafeed)
+            frmMain.SaveM4Setting("MT4Path", mt4Path)
             If mt4 IsNot Nothing Then
                 mt4.Kill()
                 mt4.WaitForExit()
@@ -134,39 +138,71 @@ Public Class MetaTraderTests
     ''' </summary>
     <Fact>
     Public Sub AutoTradingPlacesTheOrderWhenItsConditionsAreMet()
-        Dim mt4Path As String = frmMain.GetM4Setting("MT4Path", "")
-        frmMain.SaveM4Setting("MT4Path", IO.Path.GetTempPath())
-        Try
-            WithMain(True, Sub(main)
-                               main.mnuWelvarix.PerformClick()
-                               Dim w As ctlWelvarix = main.m_ctlWelvarix
-                               w.tcWelvarix.SelectedTab = w.TabPageTrading
-                               Assert.True(w.pnlTradingControls.Visible)
-                               Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
-                               w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
-                               w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
-                               ' EUR above High and USD at or below Low: a buy.
-                               w.txtTradingHigh.Text = "-100"
-                               w.txtTradingLow.Text = "100"
-                               w.txtTradingMaxSpread.Text = "5"
-                               w.txtTradingPips.Text = "3"
-                               w.txtTradingVolume.Text = "0.5"
-                               w.btnTradingSaveSettings.PerformClick()
-                               Assert.Equal("EURUSD", main.dsWelvarix.AutoTrading.Single().Symbol)
+        WithMain(True, Sub(main)
+                           main.mnuWelvarix.PerformClick()
+                           Dim w As ctlWelvarix = main.m_ctlWelvarix
+                           w.tcWelvarix.SelectedTab = w.TabPageTrading
+                           Assert.True(w.pnlTradingControls.Visible)
+                           Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
+                           w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
+                           w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
+                           ' EUR above High and USD at or below Low: a buy.
+                           w.txtTradingHigh.Text = "-100"
+                           w.txtTradingLow.Text = "100"
+                           w.txtTradingMaxSpread.Text = "5"
+                           w.txtTradingPips.Text = "3"
+                           w.txtTradingVolume.Text = "0.5"
+                           w.btnTradingSaveSettings.PerformClick()
+                           Assert.Equal("EURUSD", main.dsWelvarix.AutoTrading.Single().Symbol)
 
-                               Dim dialogs As List(Of String) = Answer("Yes", Sub() WaitFor(Function() main.dsWelvarix.Mt4Orders.Count > 0, 30))
-                               Assert.Equal("Automatic Trading", dialogs.First())
-                               Dim order As WelvarixDs.Mt4OrdersRow = main.dsWelvarix.Mt4Orders.Single()
-                               Assert.Equal("EURUSD", order.Symbol)
-                               Assert.Equal("0.5", order.Size)
-                               Dim mt As New MetaTraderApi.MetaTrader(Nothing, 0)
-                               Assert.True(mt.OrderSelect(CInt(order.Order), MetaTraderApi.SelectMode.SELECT_BY_TICKET))
-                               Assert.Equal(mt.MarketInfo("EURUSD", MetaTraderApi.InfoMode.MODE_ASK), mt.OrderOpenPrice())
-                               Assert.True(WaitFor(Function() main.dsWelvarix.AutoTrading.Count = 0, 5))
-                           End Sub)
-        Finally
-            frmMain.SaveM4Setting("MT4Path", mt4Path)
-        End Try
+                           Dim dialogs As List(Of String) = Answer("Yes", Sub() WaitFor(Function() main.dsWelvarix.Mt4Orders.Count > 0, 30))
+                           Assert.Equal("Automatic Trading", dialogs.First())
+                           Dim order As WelvarixDs.Mt4OrdersRow = main.dsWelvarix.Mt4Orders.Single()
+                           Assert.Equal("EURUSD", order.Symbol)
+                           Assert.Equal("0.5", order.Size)
+                           Dim mt As New MetaTraderApi.MetaTrader(Nothing, 0)
+                           Assert.True(mt.OrderSelect(CInt(order.Order), MetaTraderApi.SelectMode.SELECT_BY_TICKET))
+                           Assert.Equal(mt.MarketInfo("EURUSD", MetaTraderApi.InfoMode.MODE_ASK), mt.OrderOpenPrice())
+                           Assert.True(WaitFor(Function() main.dsWelvarix.AutoTrading.Count = 0, 5))
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A watch row not at market opens the new-order form as a Sell Limit; the price entered there
+    ''' is sent as a pending order and listed in the portfolio.
+    ''' </summary>
+    <Fact>
+    Public Sub AWatchRowNotAtMarketSendsThePendingOrderOfTheOrderForm()
+        WithMain(True, Sub(main)
+                           main.mnuWelvarix.PerformClick()
+                           Dim w As ctlWelvarix = main.m_ctlWelvarix
+                           w.tcWelvarix.SelectedTab = w.TabPageTrading
+                           Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
+                           w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
+                           w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
+                           w.txtTradingHigh.Text = "-100"
+                           w.txtTradingLow.Text = "100"
+                           w.txtTradingMaxSpread.Text = "5"
+                           w.txtTradingPips.Text = "3"
+                           w.txtTradingVolume.Text = "0.5"
+                           Assert.Equal({"Pending Execution"}, Answer("OK", Sub() w.rbtnTradingMarketNo.Checked = True))
+                           w.btnTradingSaveSettings.PerformClick()
+
+                           Dim mt As New MetaTraderApi.MetaTrader(Nothing, 0)
+                           Dim price As Double = Math.Round(mt.MarketInfo("EURUSD", MetaTraderApi.InfoMode.MODE_BID) + 0.005, 4)
+                           Dim seen As List(Of String) = Answering(Sub() WaitFor(Function() main.dsWelvarix.Mt4Orders.Count > 0, 30),
+                                                                   Sub(f)
+                                                                       Dim order As frmMT4NewOrder = CType(f, frmMT4NewOrder)
+                                                                       order.udPriceAt.Value = CDec(price)
+                                                                       order.cmdPlaceOrder.PerformClick()
+                                                                       order.Close()
+                                                                   End Sub)
+                           Assert.Equal({"Sell Limit (Pending Order)"}, seen)
+                           Dim row As WelvarixDs.Mt4OrdersRow = main.dsWelvarix.Mt4Orders.Single()
+                           Assert.Equal("Sell Limit", row.Type)
+                           Assert.True(mt.OrderSelect(CInt(row.Order), MetaTraderApi.SelectMode.SELECT_BY_TICKET))
+                           Assert.Equal(price, mt.OrderOpenPrice())
+                       End Sub)
     End Sub
 
     ''' <summary>

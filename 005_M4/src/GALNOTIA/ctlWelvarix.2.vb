@@ -223,7 +223,7 @@ Partial Public Class ctlWelvarix
 
             dgvWeeklyChart.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
             dgvWeeklyChart.ScrollBars = ScrollBars.Vertical
-            dgvWeeklyChart.Width = dgvWeeklyChart.Columns.GetColumnsWidth(DataGridViewElementStates.Displayed) + MARGIN_HEIGHT
+            dgvWeeklyChart.Width = dgvWeeklyChart.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + MARGIN_HEIGHT
             dgvWeeklyChart.Visible = True
 
         End If
