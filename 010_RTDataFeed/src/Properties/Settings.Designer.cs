@@ -15,7 +15,7 @@ namespace RTDataFeed.Properties {
         
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/data/service.asmx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://platform.jalvador.com/data/service.asmx")]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
         public string RTDataFeed_jalvador_platform_Service {
             get {
@@ -25,7 +25,7 @@ namespace RTDataFeed.Properties {
 
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/getdataserver.htx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://www.ddfplus.com/getdataserver.htx")]
         public string DataServerLookupUrl {
             get {
                 return ((string)(this["DataServerLookupUrl"]));
@@ -34,7 +34,7 @@ namespace RTDataFeed.Properties {
         
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("127.0.0.1:8740")]
+        [global::System.Configuration.DefaultSettingValueAttribute("qs01.ddfplus.com")]
         public string DefaultQuoteServer {
             get {
                 return ((string)(this["DefaultQuoteServer"]));
@@ -43,7 +43,7 @@ namespace RTDataFeed.Properties {
         
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/isv/data.htx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://datasrv.ddfplus.com/isv/data.htx")]
         public string HistoryUrl {
             get {
                 return ((string)(this["HistoryUrl"]));
@@ -52,7 +52,7 @@ namespace RTDataFeed.Properties {
         
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8740/data/demo.txt")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://platform.jalvador.com/data/demo.txt")]
         public string DemoHistoryUrl {
             get {
                 return ((string)(this["DemoHistoryUrl"]));
