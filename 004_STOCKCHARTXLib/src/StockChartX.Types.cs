@@ -107,7 +107,8 @@ namespace STOCKCHARTXLib
     }
 
     /// <summary>
-    /// Named by the interface signatures only; no caller uses a member.
+    /// The line study that DrawLineStudy lets the user draw; frmMain's Draw_Click passes the one of
+    /// the toolbar button clicked.
     /// </summary>
     public enum StudyType
     {
