@@ -14,7 +14,6 @@ Public Class frmMain
 
     Public Shared m_Datafeed As String = String.Empty
     Public Shared NevronPalette As New NUIPalette
-    Public Shared m_ActiveDocumentName As String = String.Empty
     Public Shared SkipStartupCharts As Boolean = False
     Public Shared StartPageURL As String = "about:blank"
 
@@ -200,7 +199,6 @@ Public Class frmMain
     End Function
 
     Private Sub ActiveDocumentChanged(ByVal sender As Object, ByVal e As DocumentEventArgs)
-        m_ActiveDocumentName = If(e.Document Is Nothing, String.Empty, e.Document.Client.Name)
         Dim chart As ctlChart = ActiveChart()
         EnableChartCommands(chart IsNot Nothing)
         If chart Is Nothing Then Return

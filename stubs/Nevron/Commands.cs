@@ -322,30 +322,24 @@ namespace Nevron.UI.WinForm.Controls
     public class NCommandBarsManager : Component
     {
         private readonly List<NToolbar> toolbars = new List<NToolbar>();
+        private readonly Control parentControl;
 
         public NCommandBarsManager(Control parentControl)
         {
-            ParentControl = parentControl;
+            this.parentControl = parentControl;
             MenuBar = new NMenuBar { Dock = DockStyle.Top };
             parentControl.Controls.Add(MenuBar);
             if (parentControl is Form form) form.MainMenuStrip = MenuBar;
             Arrange();
         }
 
-        public Control ParentControl { get; }
-
         public NMenuBar MenuBar { get; }
-
-        public ReadOnlyCollection<NToolbar> Toolbars
-        {
-            get { return toolbars.AsReadOnly(); }
-        }
 
         public NToolbar AddToolbar(string text)
         {
             NToolbar toolbar = new NToolbar { Text = text, Dock = DockStyle.Top };
             toolbars.Add(toolbar);
-            ParentControl.Controls.Add(toolbar);
+            parentControl.Controls.Add(toolbar);
             Arrange();
             return toolbar;
         }

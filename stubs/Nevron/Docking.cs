@@ -149,9 +149,6 @@ namespace Nevron.UI.WinForm.Docking
         /// <summary>Raised before a document closes; setting Cancel keeps it open.</summary>
         public event DocumentCancelEventHandler DocumentClosing;
 
-        /// <summary>Raised after a document was removed; its client control is disposed after this.</summary>
-        public event DocumentEventHandler DocumentClosed;
-
         /// <summary>Adds a tab for the document and makes it the active one.</summary>
         public void AddDocument(NUIDocument document)
         {
@@ -178,7 +175,6 @@ namespace Nevron.UI.WinForm.Docking
             document.Manager = null;
             tabs.TabPages.Remove(page);
             UpdateActive();
-            DocumentClosed?.Invoke(this, new DocumentEventArgs(document));
             page.Dispose();
             return true;
         }

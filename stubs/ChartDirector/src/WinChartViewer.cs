@@ -19,14 +19,12 @@ namespace ChartDirector
 
     public class WinViewPortEventArgs : EventArgs
     {
-        public WinViewPortEventArgs(bool needUpdateChart, bool needUpdateImageMap)
+        public WinViewPortEventArgs(bool needUpdateChart)
         {
             NeedUpdateChart = needUpdateChart;
-            NeedUpdateImageMap = needUpdateImageMap;
         }
 
         public bool NeedUpdateChart { get; private set; }
-        public bool NeedUpdateImageMap { get; private set; }
     }
 
     public delegate void WinViewPortEventHandler(object sender, WinViewPortEventArgs e);
@@ -94,7 +92,7 @@ namespace ChartDirector
         {
             ViewPortWidth = Math.Min(1, Math.Max(Math.Min(1, ZoomInWidthLimit), ViewPortWidth));
             ViewPortLeft = Math.Min(1 - ViewPortWidth, Math.Max(0, ViewPortLeft));
-            ViewPortChanged?.Invoke(this, new WinViewPortEventArgs(needUpdateChart, needUpdateImageMap));
+            ViewPortChanged?.Invoke(this, new WinViewPortEventArgs(needUpdateChart));
         }
 
         // Where x falls across the chart's plot area, from 0 (left edge) to 1 (right edge).
