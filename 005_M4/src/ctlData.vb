@@ -66,7 +66,8 @@ Public Class ctlData
     Public Sub StartFeed()
         If frmMain.m_Datafeed = Constants.DATAFEED_DS Then
             xDataServerClient.LoadSymbols()
-            ConnectFeed()
+            NewClient()
+            Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_Client.ConnectToDSServer())
         ElseIf frmMain.m_Datafeed = Constants.DATAFEED_BARCHART Then
             StartBarchartFeed()
         End If
@@ -74,15 +75,14 @@ Public Class ctlData
     End Sub
 
     ''' <summary>
-    ''' Connects a new TIC Data Server client; the watched symbols are subscribed on it anew (a
-    ''' disconnected client keeps its list of subscriptions and would refuse them).
+    ''' A new TIC Data Server client, not connected yet; the watched symbols are subscribed on it
+    ''' anew once it is (a disconnected client keeps its subscriptions and refuses them again).
     ''' </summary>
-    Public Sub ConnectFeed()
+    Public Sub NewClient()
         m_Client = New xDataServerClient(Me)
         SyncLock m_Wanted
             m_Subscribed.Clear()
         End SyncLock
-        Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_Client.ConnectToDSServer())
     End Sub
 
 #Region "History"

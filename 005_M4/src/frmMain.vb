@@ -517,11 +517,13 @@ Public Class frmMain
     Private Sub mnuConnect_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuConnect.Click
         If m_ctlData.m_Client Is Nothing OrElse m_ctlData.m_Client.Connected Then Return
         m_Datafeed = Constants.DATAFEED_DS
-        m_ctlData.ConnectFeed()
+        Threading.ThreadPool.QueueUserWorkItem(Sub(o) m_ctlData.m_Client.ConnectToDSServer())
     End Sub
 
     Private Sub mnuDisconnect_Click(ByVal sender As Object, ByVal e As CommandEventArgs) Handles mnuDisconnect.Click
-        If m_ctlData.m_Client IsNot Nothing AndAlso m_ctlData.m_Client.Connected Then m_ctlData.m_Client.Disconnect()
+        If m_ctlData.m_Client Is Nothing OrElse Not m_ctlData.m_Client.Connected Then Return
+        m_ctlData.m_Client.Disconnect()
+        m_ctlData.NewClient()
     End Sub
 #End Region
 

@@ -11,13 +11,14 @@ Public Class BarchartTests
     Private Shared ReadOnly DdfServerExe As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "ddfplus", "Server", "bin", "Debug", "net48", "DdfServer.exe"))
 
     ''' <summary>
-    ''' Gives 010's settings the Barchart addresses of this process's configuration (WelvarixFX's
-    ''' App.config): under Mono settings read only the entry program's configuration, and the test
-    ''' process has no entry program.
+    ''' Gives 010's settings the Barchart addresses of WelvarixFX's configuration (WelvarixFX.exe.config):
+    ''' under Mono settings read only the entry program's configuration, and the test process has no
+    ''' entry program.
     ''' </summary>
     Shared Sub New()
         Dim settings As Configuration.ApplicationSettingsBase = GetType(RTDataFeed.Connection).Assembly.GetType("RTDataFeed.Properties.Settings").GetProperty("Default").GetValue(Nothing)
-        For Each setting As Configuration.SettingElement In CType(Configuration.ConfigurationManager.GetSection("applicationSettings/RTDataFeed.Properties.Settings"), Configuration.ClientSettingsSection).Settings
+        Dim config As Configuration.Configuration = Configuration.ConfigurationManager.OpenExeConfiguration(GetType(frmMain).Assembly.Location)
+        For Each setting As Configuration.SettingElement In CType(config.GetSection("applicationSettings/RTDataFeed.Properties.Settings"), Configuration.ClientSettingsSection).Settings
             settings(setting.Name) = setting.Value.ValueXml.InnerText
         Next
     End Sub
