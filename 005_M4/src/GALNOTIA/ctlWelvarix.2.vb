@@ -223,7 +223,7 @@ Partial Public Class ctlWelvarix
 
             dgvWeeklyChart.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
             dgvWeeklyChart.ScrollBars = ScrollBars.Vertical
-            dgvWeeklyChart.Width = dgvWeeklyChart.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + MARGIN_HEIGHT
+            dgvWeeklyChart.Width = dgvWeeklyChart.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Sum(Function(c) c.Width) + MARGIN_HEIGHT
             dgvWeeklyChart.Visible = True
 
         End If
