@@ -89,6 +89,26 @@ Public Class MetaTraderTests
         Return seen
     End Function
 
+    ''' <summary>
+    ''' Opens Welvarix's Trading tab and fills a watch row of EUR/USD whose condition holds (EUR
+    ''' above High and USD at or below Low: a buy), not saved yet.
+    ''' </summary>
+    Private Shared Function WatchEurUsd(ByVal main As frmMain) As ctlWelvarix
+        main.mnuWelvarix.PerformClick()
+        Dim w As ctlWelvarix = main.m_ctlWelvarix
+        w.tcWelvarix.SelectedTab = w.TabPageTrading
+        Assert.True(w.pnlTradingControls.Visible)
+        Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
+        w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
+        w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
+        w.txtTradingHigh.Text = "-100"
+        w.txtTradingLow.Text = "100"
+        w.txtTradingMaxSpread.Text = "5"
+        w.txtTradingPips.Text = "3"
+        w.txtTradingVolume.Text = "0.5"
+        Return w
+    End Function
+
     <Fact>
     Public Sub NewOrderRefusesTwoDigitPipsThenPlacesMarketAndPendingOrders()
         WithMain(True, Sub(main)
@@ -139,20 +159,7 @@ Public Class MetaTraderTests
     <Fact>
     Public Sub AutoTradingPlacesTheOrderWhenItsConditionsAreMet()
         WithMain(True, Sub(main)
-                           main.mnuWelvarix.PerformClick()
-                           Dim w As ctlWelvarix = main.m_ctlWelvarix
-                           w.tcWelvarix.SelectedTab = w.TabPageTrading
-                           Assert.True(w.pnlTradingControls.Visible)
-                           Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
-                           w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
-                           w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
-                           ' EUR above High and USD at or below Low: a buy.
-                           w.txtTradingHigh.Text = "-100"
-                           w.txtTradingLow.Text = "100"
-                           w.txtTradingMaxSpread.Text = "5"
-                           w.txtTradingPips.Text = "3"
-                           w.txtTradingVolume.Text = "0.5"
-                           w.btnTradingSaveSettings.PerformClick()
+                           WatchEurUsd(main).btnTradingSaveSettings.PerformClick()
                            Assert.Equal("EURUSD", main.dsWelvarix.AutoTrading.Single().Symbol)
 
                            Dim dialogs As List(Of String) = Answer("Yes", Sub() WaitFor(Function() main.dsWelvarix.Mt4Orders.Count > 0, 30))
@@ -174,17 +181,7 @@ Public Class MetaTraderTests
     <Fact>
     Public Sub AWatchRowNotAtMarketSendsThePendingOrderOfTheOrderForm()
         WithMain(True, Sub(main)
-                           main.mnuWelvarix.PerformClick()
-                           Dim w As ctlWelvarix = main.m_ctlWelvarix
-                           w.tcWelvarix.SelectedTab = w.TabPageTrading
-                           Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
-                           w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
-                           w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
-                           w.txtTradingHigh.Text = "-100"
-                           w.txtTradingLow.Text = "100"
-                           w.txtTradingMaxSpread.Text = "5"
-                           w.txtTradingPips.Text = "3"
-                           w.txtTradingVolume.Text = "0.5"
+                           Dim w As ctlWelvarix = WatchEurUsd(main)
                            Assert.Equal({"Pending Execution"}, Answer("OK", Sub() w.rbtnTradingMarketNo.Checked = True))
                            w.btnTradingSaveSettings.PerformClick()
 
