@@ -47,14 +47,15 @@ Public Class BarchartTests
     End Function
 
     ''' <summary>
-    ''' Runs the body on a shown main window started with the Barchart feed; the TIC feed that the
-    ''' other tests expect is selected again afterwards.
+    ''' Runs the body on a shown main window started with the Barchart feed and the time zone that
+    ''' stubs/settings.sh sets; the TIC feed that the other tests expect is selected again afterwards.
     ''' </summary>
     Private Shared Sub WithBarchart(ByVal body As Action(Of frmMain))
         Dim server As Process = UseLocalDdfServer()
         Try
             Ui.Run(Sub()
                        frmMain.SaveM4Setting("Datafeed", Constants.DATAFEED_BARCHART)
+                       frmMain.SaveM4Setting("TimeZone", "America/Chicago")
                        frmMain.SkipStartupCharts = True
                        Try
                            Using main As New frmMain
