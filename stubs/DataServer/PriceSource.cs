@@ -11,7 +11,8 @@ namespace TicDataServer
     /// Prices of each symbol at any time, from the minute offsets of one hour in prices.csv. The
     /// hour repeats at three scales: minutes within an hour (weight 1), hours within 60 hours
     /// (weight 8) and 60-hour spans within 150 days (weight 64); each scale is interpolated
-    /// linearly between its points, so prices move every second and bars of any size differ.
+    /// linearly between its points, so prices move in most seconds (not in a minute whose two
+    /// points and the hour's are equal) and bars of any size differ.
     /// </summary>
     public class PriceSource
     {

@@ -86,12 +86,9 @@ Public Class BarchartTests
                          Assert.NotNull(chart)
                          Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                          Assert.True(x.RecordCount > 10)
-                         Dim close As Func(Of Double) = Function() x.GetValue("EURUSD.close", x.RecordCount)
-                         Dim before As Double = close()
-                         Assert.True(WaitFor(Function()
-                                                 Dim bid As Double = main.m_ctlData.GetLatestItem("EURUSD", "bid")
-                                                 Return bid > 0 AndAlso bid <> before AndAlso close() = bid
-                                             End Function, 30))
+                         ' A quote sets the close of the last bar and restarts its volume (quotes carry none
+                         ' here); the price itself may stay the same for a minute.
+                         Assert.True(WaitFor(Function() x.GetValue("EURUSD.volume", x.RecordCount) = 0 AndAlso x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.GetLatestItem("EURUSD", "bid"), 30))
                      End Sub)
     End Sub
 
