@@ -76,7 +76,7 @@ Public Class BarchartTests
     End Sub
 
     ''' <summary>
-    ''' A new minute chart loads its history through the feed, and the quotes then move its last bar.
+    ''' A new minute chart loads its history through the feed, and the quotes then update its last bar.
     ''' </summary>
     <Fact>
     Public Sub NewChartLoadsHistoryAndLiveQuotesUpdateTheLastBar()
@@ -87,8 +87,9 @@ Public Class BarchartTests
                          Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                          Assert.True(x.RecordCount > 10)
                          ' A quote sets the close of the last bar and restarts its volume (quotes carry none
-                         ' here); the price itself may stay the same for a minute.
-                         Assert.True(WaitFor(Function() x.GetValue("EURUSD.volume", x.RecordCount) = 0 AndAlso x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.GetLatestItem("EURUSD", "bid"), 30))
+                         ' here); a new minute opens a new record. The price may stay the same for a minute.
+                         Dim records As Integer = x.RecordCount
+                         Assert.True(WaitFor(Function() x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.GetLatestItem("EURUSD", "bid") AndAlso (x.GetValue("EURUSD.volume", x.RecordCount) = 0 OrElse x.RecordCount > records), 70))
                      End Sub)
     End Sub
 
