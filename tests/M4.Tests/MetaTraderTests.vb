@@ -96,18 +96,26 @@ Public Class MetaTraderTests
     Private Shared Function WatchEurUsd(ByVal main As frmMain) As ctlWelvarix
         main.mnuWelvarix.PerformClick()
         Dim w As ctlWelvarix = main.m_ctlWelvarix
+        FillTradingRow(w, "EUR", "USD", "-100", "100")
+        Return w
+    End Function
+
+    ''' <summary>
+    ''' Selects Welvarix's Trading tab, waits for the strengths, and fills a watch row of the two
+    ''' currencies with the zone bounds given (spread 5, 3 pips, volume 0.5), not saved yet.
+    ''' </summary>
+    Friend Shared Sub FillTradingRow(ByVal w As ctlWelvarix, ByVal currency1 As String, ByVal currency2 As String, ByVal high As String, ByVal low As String)
         w.tcWelvarix.SelectedTab = w.TabPageTrading
         Assert.True(w.pnlTradingControls.Visible)
         Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
-        w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("EUR")
-        w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("USD")
-        w.txtTradingHigh.Text = "-100"
-        w.txtTradingLow.Text = "100"
+        w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf(currency1)
+        w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf(currency2)
+        w.txtTradingHigh.Text = high
+        w.txtTradingLow.Text = low
         w.txtTradingMaxSpread.Text = "5"
         w.txtTradingPips.Text = "3"
         w.txtTradingVolume.Text = "0.5"
-        Return w
-    End Function
+    End Sub
 
     <Fact>
     Public Sub NewOrderRefusesTwoDigitPipsThenPlacesMarketAndPendingOrders()

@@ -157,16 +157,7 @@ Public Class WelvarixTests
             Threading.Thread.Sleep(3000)
             IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Mt4Order.xml"))
             WithWelvarix(Sub(main, w)
-                             w.tcWelvarix.SelectedTab = w.TabPageTrading
-                             Assert.True(w.pnlTradingControls.Visible)
-                             Assert.True(WaitFor(Function() w.txtTradingEUR.Text <> "" AndAlso w.txtTradingUSD.Text <> "", 60))
-                             w.cboTradingCurrency1.SelectedIndex = w.cboTradingCurrency1.Items.IndexOf("USD")
-                             w.cboTradingCurrency2.SelectedIndex = w.cboTradingCurrency2.Items.IndexOf("EUR")
-                             w.txtTradingHigh.Text = "8"
-                             w.txtTradingLow.Text = "2"
-                             w.txtTradingMaxSpread.Text = "5"
-                             w.txtTradingPips.Text = "3"
-                             w.txtTradingVolume.Text = "0.5"
+                             MetaTraderTests.FillTradingRow(w, "USD", "EUR", "8", "2")
                              Dim offered() As String = Nothing
                              Dim seen As List(Of String) = Answering(Sub() w.btnTradingSaveSettings.PerformClick(),
                                  Sub(f)
