@@ -134,6 +134,7 @@ Public Class ctlData
         If data Is Nothing OrElse data.lstBarData.Count < 3 Then Return Nothing
         Dim chart As New ctlChart(m_frmMain, Me, data)
         AddWatch(symbol, chart, per, interval)
+        ContinueLastBar(symbol, chart, data.lstBarData.ToArray())
         DDFWatch(symbol, True)
         Return chart
     End Function
@@ -155,11 +156,27 @@ Public Class ctlData
             AddWatch(symbol, subscriber, per, barSize)
             DDFWatch(symbol, True)
         End If
-        If frmMain.m_Datafeed <> Constants.DATAFEED_DS Then Return MyBase.GetHistory(symbol, subscriber, per, barSize, barCount)
+        If frmMain.m_Datafeed <> Constants.DATAFEED_DS Then Return ContinueLastBar(symbol, subscriber, MyBase.GetHistory(symbol, subscriber, per, barSize, barCount))
         Dim endDate As Date = Date.Now
         Dim data As ChartData = GetMT4HistoryData(symbol, per, barSize, endDate.AddMinutes(-CDbl(barCount) * barSize * MinutesPerUnit(per)), endDate)
         If data Is Nothing Then Return Nothing
-        Return data.lstBarData.ToArray()
+        Return ContinueLastBar(symbol, subscriber, data.lstBarData.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' The subscriber's watch goes on from the last bar of its history, so the quotes extend that
+    ''' bar instead of starting it again; returns the bars.
+    ''' </summary>
+    Private Function ContinueLastBar(ByVal symbol As String, ByVal subscriber As IDataSubscriber, ByVal bars() As BarData) As BarData()
+        If subscriber Is Nothing OrElse bars Is Nothing OrElse bars.Length = 0 Then Return bars
+        Dim last As BarData = bars(bars.Length - 1)
+        SyncLock m_Watches
+            For Each w As Watch In m_Watches.FindAll(Function(x) x.Subscriber Is subscriber AndAlso String.Equals(x.Symbol, symbol, StringComparison.InvariantCultureIgnoreCase))
+                w.BarStart = BarStart(last.TradeDate, w.Periodicity, w.BarSize)
+                w.Bar = New DataManager.BarData With {.TradeDate = w.BarStart, .OpenPrice = last.OpenPrice, .HighPrice = last.HighPrice, .LowPrice = last.LowPrice, .ClosePrice = last.ClosePrice}
+            Next
+        End SyncLock
+        Return bars
     End Function
 
     Friend Shared Function MinutesPerUnit(ByVal per As Periodicity) As Double
@@ -174,7 +191,7 @@ Public Class ctlData
     End Function
 
     ''' <summary>
-    ''' Sheet name and save prompt title: "Symbol BarSize Min|Hour|Day|Wk", as ImportFromExcel reads it.
+    ''' Sheet name and save prompt title: "Symbol BarSize Min|Hour|Day|Wk|Month"; ImportFromExcel reads all but Month.
     ''' </summary>
     Public Function GetChartTitle(ByVal symbol As String, ByVal per As Periodicity, ByVal barSize As Integer) As String
         Dim unit As String
@@ -182,6 +199,7 @@ Public Class ctlData
             Case Periodicity.Hourly : unit = "Hour"
             Case Periodicity.Daily : unit = "Day"
             Case Periodicity.Weekly : unit = "Wk"
+            Case Periodicity.Monthly : unit = "Month"
             Case Else : unit = "Min"
         End Select
         Return symbol & " " & barSize & " " & unit

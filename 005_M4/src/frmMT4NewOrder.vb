@@ -403,7 +403,7 @@ Public Class frmMT4NewOrder
             Else
                 ShowMessageOrderPending("#" & myOrder.Ticket & cboPendingType.Text & cboVolume.Text & myOrder.Symbol & " at " & udPriceAt.Value & " successful")
 
-                LoadMt4OrderData(myOrder.Symbol, cboPendingType.Text, cboVolume.Text, udPriceAt.Value, IIf(lblBuySL.Text = 0, "0", lblBuySL.Text.ToString), IIf(lblBuyTP.Text = 0, "0", lblBuyTP.Text.ToString), lblAsk.Text, myOrder.Ticket)
+                LoadMt4OrderData(myOrder.Symbol, cboPendingType.Text, cboVolume.Text, udPriceAt.Value, IIf(udStoploss.Value = 0, "0", udStoploss.Value.ToString), IIf(udTakeprofit.Value = 0, "0", udTakeprofit.Value.ToString), lblAsk.Text, myOrder.Ticket)
 
             End If
 

@@ -112,8 +112,9 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Saves each open chart and its selection, so the next start reopens them; a chart opened
-    ''' from a file is saved under its title.
+    ''' Saves each open chart and its selection, so the next start reopens them. Each chart has a
+    ''' file of its own, named by its row; a chart opened from a file keeps its title as the file's
+    ''' name, in a folder named by its row.
     ''' </summary>
     Private Sub SaveOpenCharts()
         Dim ds As New ChartSettingsDS
@@ -123,7 +124,8 @@ Public Class frmMain
             Dim chart As ctlChart = TryCast(doc.Client, ctlChart)
             If chart Is Nothing OrElse chart.StockChartX1.RecordCount < 3 Then Continue For
             Dim cs As ChartSelection = chart.GetChartSelection()
-            Dim file As String = IO.Path.Combine(folder, If(cs.Symbol Is Nothing, doc.Text, CStr(ds.ChartInfo.Count)) & ".icx")
+            Dim file As String = IO.Path.Combine(folder, CStr(ds.ChartInfo.Count) & If(cs.Symbol Is Nothing, IO.Path.DirectorySeparatorChar & doc.Text, "") & ".icx")
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
             chart.StockChartX1.SaveFile(file)
             ds.ChartInfo.AddChartInfoRow(cs.Symbol, CInt(cs.Periodicity), cs.Interval, cs.startDate, cs.endDate, file)
         Next
@@ -294,6 +296,11 @@ Public Class frmMain
         End Try
         If chart Is Nothing Then
             ShowStatus("No data for " & cs.Symbol)
+            ' The dropped chart turned the menus off; they go back to what the active document has.
+            mnuTools.Enabled = True
+            mnuColors.Enabled = True
+            mnuFileExport.Enabled = True
+            ActiveDocumentChanged(Nothing, Nothing)
             Return Nothing
         End If
         Return AddChartDocument(chart)

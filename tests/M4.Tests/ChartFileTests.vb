@@ -37,7 +37,8 @@ Public Class ChartFileTests
     Public Sub TheChartsOfTheLastSessionOpenAgainOneFromItsFile()
         UseLocalDataServer()
         Ui.Run(Sub()
-                   Dim file As String = NewFile(".icx")
+                   ' Named as the first chart's own saved file would be.
+                   Dim file As String = IO.Path.Combine(IO.Directory.CreateDirectory(NewFile("")).FullName, "0.icx")
                    Dim settings As String = IO.Path.Combine(Application.StartupPath, "ChartSettings.xml")
                    Try
                        Using main As New frmMain
@@ -45,6 +46,9 @@ Public Class ChartFileTests
                            Answering(Sub() main.mnuFileLoadChart.PerformClick(), FileName(file))
                            Answering(Sub() main.mnuExit.PerformClick(), Click("No"), Click("No"))
                        End Using
+                       Dim saved As New ChartSettingsDS
+                       saved.ReadXml(settings)
+                       Assert.Equal(2, saved.ChartInfo.Select(Function(r) r.FilePath).Distinct().Count())
                        Using main As New frmMain
                            main.Show()
                            Assert.True(WaitFor(Function() main.m_DockManager.DocumentManager.Documents.Length = 7, 40))
@@ -53,8 +57,8 @@ Public Class ChartFileTests
                        End Using
                    Finally
                        IO.File.Delete(settings)
-                       IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Charts", IO.Path.GetFileName(file)))
-                       IO.File.Delete(file)
+                       IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "Charts"), True)
+                       IO.Directory.Delete(IO.Path.GetDirectoryName(file), True)
                    End Try
                End Sub)
     End Sub

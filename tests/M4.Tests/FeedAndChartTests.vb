@@ -119,6 +119,7 @@ Public Class FeedAndChartTests
 
                        main.cmdMN.PerformClick()
                        Assert.Equal(Periodicity.Monthly, main.ActiveChart().GetChartSelection().Periodicity)
+                       Assert.Equal("EURUSD 1 Month", main.m_DockManager.DocumentManager.ActiveDocument.Text)
                        Assert.True(main.cmdMN.Checked)
                    End Using
                End Sub)

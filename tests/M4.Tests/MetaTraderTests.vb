@@ -154,6 +154,7 @@ Public Class MetaTraderTests
 
                            Assert.Equal({"1", "2"}, main.dsWelvarix.Mt4Orders.Select(Function(r) r.Order).ToArray())
                            Assert.Equal({"BUY", "Buy Limit"}, main.dsWelvarix.Mt4Orders.Select(Function(r) r.Type).ToArray())
+                           Assert.Equal(Math.Round(price - 0.005, 5), CDbl(main.dsWelvarix.Mt4Orders(1).SL))
                            Dim saved As New WelvarixDs
                            saved.ReadXml(IO.Path.Combine(Application.StartupPath, "Mt4Order.xml"))
                            Assert.Equal(2, saved.Mt4Orders.Count)
