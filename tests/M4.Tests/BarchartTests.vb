@@ -123,6 +123,9 @@ Public Class BarchartTests
                              Assert.Null(main.m_ctlData.DataFeed)
                              Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(1).Text.StartsWith("Barchart: Sign-in failed")), 5))
                              Assert.False(main.m_ctlData.FeedReady)
+                             ' A chart asked for then has no data; the menus stay as they were.
+                             Assert.Null(main.LoadChart(New ChartSelection With {.Symbol = "EURUSD", .Periodicity = Periodicity.Minutely, .Interval = 1, .startDate = Date.Now.AddHours(-2), .endDate = Date.Now}))
+                             Assert.True(main.mnuTools.Enabled AndAlso main.mnuColors.Enabled)
                          End Sub)
         Finally
             frmMain.SaveM4Setting("BarchartPassword", "demo")
