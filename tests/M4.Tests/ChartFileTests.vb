@@ -57,7 +57,8 @@ Public Class ChartFileTests
                        End Using
                    Finally
                        IO.File.Delete(settings)
-                       IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "Charts"), True)
+                       Dim charts As String = IO.Path.Combine(Application.StartupPath, "Charts")
+                       If IO.Directory.Exists(charts) Then IO.Directory.Delete(charts, True)
                        IO.Directory.Delete(IO.Path.GetDirectoryName(file), True)
                    End Try
                End Sub)
