@@ -173,6 +173,8 @@ namespace Nevron.UI.WinForm.Docking
             documents.Remove(document);
             document.Page = null;
             document.Manager = null;
+            ContainerControl form = tabs.FindForm();
+            if (form != null && page.Contains(form.ActiveControl)) form.ActiveControl = tabs;
             tabs.TabPages.Remove(page);
             UpdateActive();
             page.Dispose();
