@@ -86,10 +86,11 @@ Public Class BarchartTests
                          Assert.NotNull(chart)
                          Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                          Assert.True(x.RecordCount > 10)
-                         ' A quote sets the close of the last bar and restarts its volume (quotes carry none
-                         ' here); a new minute opens a new record. The price may stay the same for a minute.
-                         Dim records As Integer = x.RecordCount
-                         Assert.True(WaitFor(Function() x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.GetLatestItem("EURUSD", "bid") AndAlso (x.GetValue("EURUSD.volume", x.RecordCount) = 0 OrElse x.RecordCount > records), 70))
+                         ' The feed passes on a quote only when the price changed, which may take minutes,
+                         ' but the first quote of the new subscription is handed on after LoadChart returns.
+                         ' Its bid becomes the close of the last bar, here first set to a price no quote has.
+                         x.EditValueByRecord("EURUSD.close", x.RecordCount, -1)
+                         Assert.True(WaitFor(Function() x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.GetLatestItem("EURUSD", "bid")))
                      End Sub)
     End Sub
 
