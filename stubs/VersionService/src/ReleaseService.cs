@@ -9,7 +9,9 @@ using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
+using System.Net;
 using System.ServiceModel;
+using System.ServiceModel.Channels;
 using VersionManager.WelvarixService;
 
 namespace VersionService
@@ -30,22 +32,35 @@ namespace VersionService
 
         public DataSet GetLatestVersions(string currentVersion)
         {
+            CloseConnection();
             return BuildReleaseInfo(currentVersion, false);
         }
 
         public DataSet GetLatestVersionsWithSubFolders(string currentVersion)
         {
+            CloseConnection();
             return BuildReleaseInfo(currentVersion, true);
         }
 
         public bool IsUpdateAvailable(string currentVersion)
         {
+            CloseConnection();
             return NewerReleases(currentVersion).Any(r => ReleaseFiles(r, false).Any());
         }
 
         public bool IsUpdateAvailableForSubFolders(string currentVersion)
         {
+            CloseConnection();
             return NewerReleases(currentVersion).Any(r => ReleaseFiles(r, true).Any());
+        }
+
+        // Each answer asks the client to close its connection: under load Mono's HttpWebRequest can miss
+        // the answer to a second request on a kept-alive connection and waits until it times out.
+        private static void CloseConnection()
+        {
+            HttpResponseMessageProperty reply = new HttpResponseMessageProperty();
+            reply.Headers[HttpResponseHeader.Connection] = "close";
+            OperationContext.Current.OutgoingMessageProperties[HttpResponseMessageProperty.Name] = reply;
         }
 
         // Releases newer than the given version, oldest first, so that a newer file is installed last.
