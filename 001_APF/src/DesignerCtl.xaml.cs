@@ -931,7 +931,7 @@ namespace APF
                 {
                     wCoeff = (Lower[i].Y - Lower[i + 1].Y) / (Lower[i].X - Lower[i + 1].X);
                     wBias = Lower[i].Y - (wCoeff) * Lower[i].X;
-                    Lower[i + 1] = new Point(Upper[Upper.Count - 1].X, wCoeff * Lower[i + 1].X + wBias);
+                    Lower[i + 1] = new Point(Upper[Upper.Count - 1].X, wCoeff * tmpX + wBias);
 
                     // Vertices after the moved one are dropped together with their ellipses and
                     // segments, so the three lists keep one segment per adjacent pair of vertices.
@@ -963,7 +963,7 @@ namespace APF
                 {
                     wCoeff = (Upper[i].Y - Upper[i + 1].Y) / (Upper[i].X - Upper[i + 1].X);
                     wBias = Upper[i].Y - wCoeff * Upper[i].X;
-                    Upper[i + 1] = new Point(Lower[Lower.Count - 1].X, wCoeff * Upper[i + 1].X + wBias);
+                    Upper[i + 1] = new Point(Lower[Lower.Count - 1].X, wCoeff * tmpX + wBias);
                     
                     Upper.RemoveRange(i + 2, Upper.Count - (i + 2));
                     UpperSel[i + 1].SetValue(Canvas.LeftProperty, GetX(Upper[i + 1].X) - SelSize);
@@ -993,7 +993,7 @@ namespace APF
                 {
                     wCoeff = (Lower[i].Y - Lower[i + 1].Y) / (Lower[i].X - Lower[i + 1].X);
                     wBias = Lower[i].Y - wCoeff * Lower[i].X;
-                    Lower[i] = new Point(Upper[0].X, wCoeff * Lower[i].X + wBias);
+                    Lower[i] = new Point(Upper[0].X, wCoeff * Upper[0].X + wBias);
                     
                     Lower.RemoveRange(0, i);
                     // LowerSel still holds the ellipses about to be removed, so index i is the
@@ -1024,7 +1024,7 @@ namespace APF
                 {
                     wCoeff = (Upper[i].Y - Upper[i + 1].Y) / (Upper[i].X - Upper[i + 1].X);
                     wBias = Upper[i].Y - wCoeff * Upper[i].X;
-                    Upper[i] = new Point(Lower[0].X, wCoeff * Upper[i].X + wBias);
+                    Upper[i] = new Point(Lower[0].X, wCoeff * Lower[0].X + wBias);
                     
                     Upper.RemoveRange(0, i);
                     UpperSel[i].SetValue(Canvas.LeftProperty, GetX(Upper[0].X) - SelSize);
@@ -1286,15 +1286,18 @@ namespace APF
             var el = (Ellipse)sender;
             Point p = e.GetPosition(G);
 
+            if (!SelMoveStarted)
+                return;
+
             SelMoveStarted = false;
            
-            // Next, the release position is stored as fractions into the list chosen at press
+            // Next, the last accepted position is stored as fractions into the list chosen at press
             // time. PaintLines then places lines and ellipses from the stored values, replacing
             // the pixel positions set while dragging.
             el.ReleaseMouseCapture();
 
             // обновить координаты точек в пикселах
-            SelPoints[SelIndex] = new Point(GetPctX(p.X), GetPctY(p.Y));
+            SelPoints[SelIndex] = new Point(GetPctX(SelStartPos.X), GetPctY(SelStartPos.Y));
             // перерисовать заливку
             CreatePolygons(DrawingModeType.Lower);
             CreatePolygons(DrawingModeType.Upper);
