@@ -300,9 +300,10 @@ namespace APF
 
 		private void miHelpContents_Click(object sender, RoutedEventArgs e)
 		{
-			// The name is relative, so it resolves against the process's current directory, which
-			// may not be the program folder.
-			System.Diagnostics.Process.Start("Apr.pdf");
+			// The name is resolved against the program's own folder rather than the process's
+			// current directory.
+			string loctn = System.IO.Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
+			System.Diagnostics.Process.Start(System.IO.Path.Combine(loctn, "Apr.pdf"));
 		}
 
 		private void miHelpAbout_Click(object sender, RoutedEventArgs e)
