@@ -106,6 +106,7 @@ namespace Common.Tests
 
                 Assert.Empty(file.CompressTicks(T0.AddMinutes(20), T0.AddMinutes(30), Periodicity.Minute, 1));
                 Assert.Empty(file.CompressTicks(T0.AddMinutes(6), T0, Periodicity.Minute, 1));
+                Assert.Empty(file.CompressTicks(T0.AddMinutes(3), T0.AddMinutes(4), Periodicity.Minute, 1));
                 var bars = file.CompressTicks(T0.AddMinutes(3), T0.AddMinutes(6), Periodicity.Minute, 1);
                 Assert.Equal(T0.AddMinutes(5), bars[0].TimeStamp);
             }

@@ -272,6 +272,11 @@ namespace JalvaDor
 
                     var TickTimeStamp = DateTime.FromBinary(brTick.ReadInt64());
 
+                    if (TickTimeStamp > DataEnd)
+                    {
+                        return retList;
+                    }
+
                     // A bar starts at its first tick's own timestamp, not on a rounded boundary.
                     var upCandleTimeStamp = TickTimeStamp;
 
@@ -340,7 +345,7 @@ namespace JalvaDor
                             lastPrice = Price;
                             highPrice = lastPrice;
                             lowPrice = lastPrice;
-                            upVolume = volume;
+                            upVolume = 0;
                         }
                     }
                 }
