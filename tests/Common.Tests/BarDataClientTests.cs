@@ -130,8 +130,10 @@ namespace Common.Tests
             Directory.Delete(dir, true);
         }
 
-        [Fact]
-        public void Client_stops_when_the_server_says_it_is_closing()
+        [Theory]
+        [InlineData(true)]
+        [InlineData(false)]
+        public void Client_stops_when_the_server_says_it_is_closing_or_drops_the_connection(bool says)
         {
             using (var host = new BarDataHost())
             {
@@ -144,7 +146,10 @@ namespace Common.Tests
                 Assert.True(host.Subscribed.WaitOne(Wait));
                 Assert.False(lost.IsSet);
 
-                host.Subscribers.SendServerClosingEx();
+                if (says)
+                    host.Subscribers.SendServerClosingEx();
+                else
+                    host.Subscribers.DisconnectAll();
                 Assert.True(lost.Wait(Wait));
                 client.Stop();
             }

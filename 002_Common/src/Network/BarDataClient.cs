@@ -297,6 +297,8 @@ namespace Common.Network
                                     dsClient.LostConection(dsClient, EventArgs.Empty);
                             }
                         }
+                        else if (nCnt == 0)
+                            bError = true;
                     } while (nCnt != 0 && memBuffer.Length < 10 * 1024);
                 }
                 catch (SocketException x)
@@ -334,7 +336,7 @@ namespace Common.Network
                                     dsClient.OnBarDataReceived(dsClient, tickData);
                                 Index += tickData.Length;
                             }
-                            else if (RecordType == CustomData.RecordTypeChar)
+                            else if (RecordType == CustomData.RecordTypeChar && Index + CustomData.Length <= memBuffer.Length)
                             {
                                 // The header is read first to learn how many payload bytes follow.
                                 memBuffer.Read(ar, 0, CustomData.Length);
@@ -386,8 +388,12 @@ namespace Common.Network
                             else
                                 break;
                         }
-                        catch
+                        catch (Exception x)
                         {
+                            // Keep Index at the stream position so later records start at the right offset.
+                            Index = (Int32)memBuffer.Position;
+                            if (dsClient.OnError != null)
+                                dsClient.OnError(dsClient, x.Message);
                         }
                     }
 
@@ -412,10 +418,10 @@ namespace Common.Network
                         memBuffer.SetLength(0);
                     }
 
-                    if ((DateTime.Now - AliveTime).TotalSeconds > 120)
-                        break;
                 }
 
+                if ((DateTime.Now - AliveTime).TotalSeconds > 120)
+                    break;
             }
             // The socket is released even if Shutdown throws.
             try
