@@ -235,7 +235,6 @@ namespace Common.Network
             GlobalData.ChangeReceivedBytes(receiveParams.m_ReceivedDataSize);
             if (receiveParams.m_Subscriber.Disconnected)
                 return;
-            receiveParams.m_InOffset += receiveParams.m_ReceivedDataSize;
             if (receiveParams.m_ReceivedDataSize + receiveParams.m_InOffset < MessageLenLen)
             {
                 receiveParams.m_InOffset += receiveParams.m_ReceivedDataSize;
