@@ -45,7 +45,10 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
 
     public IEnumerator<T> GetEnumerator()
     {
-        return (IEnumerator<T>)m_Subscribers.GetEnumerator();
+        List<T> snapshot;
+        lock (m_Subscribers)
+            snapshot = new List<T>(m_Subscribers);
+        return snapshot.GetEnumerator();
     }
     IEnumerator IEnumerable.GetEnumerator()
     {
@@ -211,10 +214,15 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
 
                     for (int i = 0; i < tmp.Count; i++)
                     {
-                        send.m_Subscriber = tmp[i];
+                        SendParams sendItem = new SendParams();
+                        sendItem.m_Buffer = send.m_Buffer;
+                        sendItem.m_InDataSize = send.m_InDataSize;
+                        sendItem.m_InOffset = send.m_InOffset;
+                        sendItem.m_CallbackProc = send.m_CallbackProc;
+                        sendItem.m_Subscriber = tmp[i];
                         try
                         {
-                            NetworkLibrary.AsyncSendData(send);
+                            NetworkLibrary.AsyncSendData(sendItem);
                         }
                         catch (SocketException)
                         {
@@ -286,6 +294,12 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
                                     // gracefully close the connection
                                     subscriber.Socket.Shutdown(SocketShutdown.Both);
                                 }
+                                catch (SocketException)
+                                {
+                                }
+                                catch (ObjectDisposedException)
+                                {
+                                }
                                 finally
                                 {
                                     WindowsObjects.ReleaseSocket(subscriber.Socket, false);
@@ -320,6 +334,8 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
                 // decueue socket
                 lock (container.m_ConnectingSubscribers)
                 {
+                    // lower flag
+                    container.m_EventToConnect.Reset();
                     Int32 count = container.m_ConnectingSubscribers.Count;
                     if (count > 0)
                     {
@@ -331,8 +347,6 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
                 }
                 if (subscribers != null)
                 {
-                    // lower flag
-                    container.m_EventToConnect.Reset();
                     // add subscriber to list
                     container._Add(subscribers);
                     // will not process subscriptions in separate thread to allow 
@@ -425,6 +439,12 @@ public class AuthenticatedSubscribers<T> : IEnumerable<T> where T : Subscriber
                 {
                     // gracefully close the connection
                     subscriber.Socket.Shutdown(SocketShutdown.Both);
+                }
+                catch (SocketException)
+                {
+                }
+                catch (ObjectDisposedException)
+                {
                 }
                 finally
                 {
