@@ -42,6 +42,7 @@ namespace Common.Network
                 m_bContinue = true;
                 m_bRemoveSubscription = false;
                 m_DisconnectedSubscribers = new Queue<Subscriber[]>();
+                m_EventStop.Reset();
 
                 m_ThreadRemoveDisconnectedSubscribers = new Thread(ThreadRemoveDisconnectedSubscribersProc);
                 m_ThreadRemoveDisconnectedSubscribers.Start(this);
@@ -251,9 +252,12 @@ namespace Common.Network
                 }
                 else
                 {
-                    lock (subscriptions.m_DisconnectedSubscribers)
+                    lock (subscriptions.m_Table)
                     {
                         subscriptions.m_Table.Clear();
+                    }
+                    lock (subscriptions.m_DisconnectedSubscribers)
+                    {
                         subscriptions.m_DisconnectedSubscribers.Clear();
                     }
                     break;
