@@ -56,10 +56,10 @@ namespace Common.Types
 
             // Names are written as ASCII without padding. Unused bytes stay zero and are trimmed
             // on read.
-            Encoding.ASCII.GetBytes(Username).CopyTo(ar, index );
+            Encoding.ASCII.GetBytes(Username, 0, Math.Min(Username.Length, StringLen), ar, index);
             index += StringLen;
 
-            Encoding.ASCII.GetBytes(Password).CopyTo(ar, index );
+            Encoding.ASCII.GetBytes(Password, 0, Math.Min(Password.Length, StringLen), ar, index);
             index += StringLen;
 
             BitConverter.GetBytes(Authenticated).CopyTo(ar, index);
