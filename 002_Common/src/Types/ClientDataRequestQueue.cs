@@ -25,7 +25,10 @@ namespace Common.Types
         /// <param name="aClientDataRequest"></param>
         public void Enqueue(ISerializable aClientDataRequest)
         {
-            m_Queue.Enqueue(aClientDataRequest);
+            lock (m_Queue)
+            {
+                m_Queue.Enqueue(aClientDataRequest);
+            }
             m_EventEnqueue.Set();
         }
 
@@ -35,7 +38,10 @@ namespace Common.Types
         /// <returns></returns>
         public ISerializable Dequeue()
         {
-            return m_Queue.Dequeue();
+            lock (m_Queue)
+            {
+                return m_Queue.Dequeue();
+            }
         }
 
         /// <summary>
