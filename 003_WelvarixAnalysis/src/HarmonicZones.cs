@@ -233,6 +233,8 @@ namespace Welvarix.Analysis
                 {
                     SetSlopedTrendLine("slope" + j, _frameValues[2], _frameValues[j + 2]);
                 }
+                var staleKey = _uniqueKey + "slope" + (_frameValues.Count - 3);
+                if (_objectsKeys.Remove(staleKey)) _plotter.DeleteTrendLine(staleKey);
             }
             else
             {
@@ -240,6 +242,8 @@ namespace Welvarix.Analysis
                 {
                     SetSlopedTrendLine("slope" + j, _frameValues[_frameValues.Count - 3], _frameValues[j - 2]);
                 }
+                var staleKey = _uniqueKey + "slope2";
+                if (_objectsKeys.Remove(staleKey)) _plotter.DeleteTrendLine(staleKey);
             }
 
             // Pads the y axis by one grid step beyond both outer levels.
@@ -266,9 +270,12 @@ namespace Welvarix.Analysis
             var key1 = _uniqueKey + key;
             var color = value1 > value2 ? Color.Red : Color.Lime;
             int count = _chart.RecordCount;
-            // A nonzero result means an existing line was moved, so the draw and colour steps are
-            // skipped.
-            if (_plotter.UpdateTrendLine(key1, value1, count - _frameSize, value2, count) != 0) return;
+            // A nonzero result means an existing line was moved, so the draw step is skipped.
+            if (_plotter.UpdateTrendLine(key1, value1, count - _frameSize, value2, count) != 0)
+            {
+                _plotter.SetTrendLineColor(key1, color);
+                return;
+            }
             _plotter.DrawTrendLine(0, key1, value1, count - _frameSize, value2, count);
             _plotter.SetTrendLineColor(key1, color);
 
@@ -310,9 +317,10 @@ namespace Welvarix.Analysis
             for (int i = 0; i < backBufferCount; i++)
             {
                 System.Diagnostics.Debug.WriteLine(records - _frameSize + i);
-                // This condition reduces to i < _frameSize. With 100 records and frame 20, the
-                // yielded bars are indices 79 to 98.
-                if (records - _frameSize + i - 1 < records - 1)
+                // The upper bound reduces to i < _frameSize, and indices below 0 are skipped while the
+                // chart holds no more bars than the frame. With 100 records and frame 20, the yielded
+                // bars are indices 79 to 98.
+                if (records - _frameSize + i - 1 >= 0 && records - _frameSize + i - 1 < records - 1)
                     yield return new ohlc
                     {
                         o = _chart.GetValue(symbol + ".open", records - _frameSize + i - 1),

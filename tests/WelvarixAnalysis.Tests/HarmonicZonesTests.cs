@@ -93,11 +93,14 @@ namespace WelvarixAnalysis.Tests
         }
 
         [Fact]
-        public void FallingFrameDrawsTheFanDownFromLevelTen()
+        public void FallingFrameDrawsTheFanDownFromLevelTenAlsoWhereARisingOneWasDrawn()
         {
-            var chart = MakeChart(25, 12);
+            var chart = MakeChart(12, 25);
             var zones = new HarmonicZones(chart, chart, "hz");
             zones.CreateFrame(20);
+            zones.Refresh();
+            chart.Bars.Clear();
+            chart.Bars.AddRange(MakeChart(25, 12).Bars);
             zones.Refresh();
 
             foreach (var j in new[] { 10, 8, 6, 4 })
