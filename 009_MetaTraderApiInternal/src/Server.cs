@@ -30,6 +30,10 @@ namespace MetaTraderApi.Internal
         {
           if (Instances[id].Port == port)
           {
+            if (ChannelServices.GetChannel(Instances[id].Channel.ChannelName) == null)
+            {
+              Instances[id] = new Server(port);
+            }
             return id;
           }
         }
