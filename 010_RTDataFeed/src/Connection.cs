@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using RTDataFeed.jalvador.platform;
 using System.IO;
 using System.Net;
+using System.Globalization;
 
 namespace RTDataFeed
 {
@@ -308,11 +309,11 @@ namespace RTDataFeed
                     if (tokens.Length > 6)
                     {
                         rBar.Symbol = tokens[0];
-                        rBar.TradeDateTime = DateTime.Parse(tokens[1].Replace("-", " "));
-                        rBar.Open = double.Parse(tokens[2]);
-                        rBar.High = double.Parse(tokens[3]);
-                        rBar.Low = double.Parse(tokens[4]);
-                        rBar.Close = double.Parse(tokens[5]);
+                        rBar.TradeDateTime = DateTime.Parse(tokens[1].Replace("-", " "), CultureInfo.InvariantCulture);
+                        rBar.Open = double.Parse(tokens[2], CultureInfo.InvariantCulture);
+                        rBar.High = double.Parse(tokens[3], CultureInfo.InvariantCulture);
+                        rBar.Low = double.Parse(tokens[4], CultureInfo.InvariantCulture);
+                        rBar.Close = double.Parse(tokens[5], CultureInfo.InvariantCulture);
                         rBar.Volume = long.Parse(tokens[6]);
                     }
                     if (tokens.Length > 7)
