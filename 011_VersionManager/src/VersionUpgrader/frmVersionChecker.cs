@@ -204,6 +204,13 @@ namespace VersionUpgrader
 
         private void DownloadFileCompleted(object sender, AsyncCompletedEventArgs e)
         {
+            if (e.Error != null || e.Cancelled)
+            {
+                lblUpdated.Text = "Download failed";
+                ControlBox = true;
+                MessageBox.Show("Version: " + Program.ProductVersionNo + (e.Error != null ? e.Error.Message : "Download cancelled."));
+                return;
+            }
             totalDownloadProgresse = totalDownloadProgresse + 100;
             ProcessData();
         }
