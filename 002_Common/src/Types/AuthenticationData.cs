@@ -42,9 +42,9 @@ namespace Common.Types
         public SerializableType Type => SerializableType.Authentication;
 
         /// <summary>
-        /// 1 + 32 * 2 + 1 + 32 = 98 bytes. The last 32 bytes cover the two 16-byte GUIDs.
+        /// 1 + 32 * 2 + 1 + 16 * 2 = 98 bytes.
         /// </summary>
-        public int Length => 1 + StringLen * 2 + 1 + 32;
+        public int Length => 1 + StringLen * 2 + AuthenticatedLen + GuidLen * 2;
 
         public byte[] Serialize()
         {
