@@ -110,7 +110,7 @@ Public Class CurrencyPairPointInTime
     Private Function Parser(ByVal str As String) As Boolean
         Dim parse As Double
 
-        Return Double.TryParse(str, parse)
+        Return Double.TryParse(str, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, Globalization.CultureInfo.InvariantCulture, parse)
 
     End Function
 
