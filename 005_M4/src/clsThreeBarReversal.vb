@@ -109,8 +109,8 @@ Imports System.Math
 				' Each inside bar widens the window by one. Example: linesReversal 3, one inside
 				' bar, i = 10 gives start 6 and count 4, which is bars 6 to 9. The current bar
 				' itself is never included.
-				highest = GetHighestHigh(i - linesReversal - normHighestHigh, linesReversal + normHighestHigh)
-				lowest = GetLowestLow(i - linesReversal - normHighestHigh, linesReversal + normHighestHigh)
+				highest = GetHighestHigh(Max(0, i - linesReversal - normHighestHigh), Min(i, linesReversal + normHighestHigh))
+				lowest = GetLowestLow(Max(0, i - linesReversal - normHighestHigh), Min(i, linesReversal + normHighestHigh))
 
 				If curDataSource = DataSource.StockChart Then
                     ' Record i + 1 is bar i. Going long flips to short when the bar's low reaches
@@ -144,7 +144,8 @@ Imports System.Math
 
 			' Buffers grow with Preserve, so values already calculated are kept. The spread is
 			' refreshed only when a new bar appears.
-			If NewBar() Then
+			Dim isNewBar As Boolean = NewBar()
+			If isNewBar Then
 				If curDataSource = DataSource.StockChart Then barCount = m_StockChartX.RecordCount _
 				Else If curDataSource = DataSource.DataArray Then barCount = m_BarData.lstBarData.Count
 				ReDim Preserve longStopBuf(barCount - 1)
@@ -182,10 +183,10 @@ Imports System.Math
 				End If
 			End If
 
-			prevBarWentHigher = curBarGoesHigher
+			If isNewBar Then prevBarWentHigher = curBarGoesHigher
 
-			highest = GetHighestHigh(i - linesReversal - normHighestHigh, linesReversal + normHighestHigh)
-			lowest = GetLowestLow(i - linesReversal - normHighestHigh, linesReversal + normHighestHigh)
+			highest = GetHighestHigh(Max(0, i - linesReversal - normHighestHigh), Min(i, linesReversal + normHighestHigh))
+			lowest = GetLowestLow(Max(0, i - linesReversal - normHighestHigh), Min(i, linesReversal + normHighestHigh))
 
             If curDataSource = DataSource.StockChart Then
                 If prevBarWentHigher AndAlso (m_StockChartX.GetValue(symbol & ".low", i + 1) <= lowest) Then curBarGoesHigher = False
@@ -512,7 +513,7 @@ Imports System.Math
 #Region "private variables"
 		'variables holding the parameters
 		Private linesReversal As UInteger
-        Private maxPairs, maxLots, fixedLots As UInteger
+        Private maxPairs As UInteger, maxLots, fixedLots As Single
 		Private risk As Single
 		Private ignoreInsideBars, displayRisk As Boolean
 		Private curDataSource As DataSource
