@@ -530,6 +530,7 @@ Partial Public Class frmWPFChart
         StockChartX1.PanelsCollection.ElementAtOrDefault(0).MaximizeBox = False
         StockChartX1.UseVolumeUpDownColors = True
         StockChartX1.Symbol = chartSymbol
+        indicatorPanelTitle = chartSymbol
 
         Dim sglZoomLimit As Double = 1.0
         Dim currentLow = StockChartX1.GetMinValue(indicatorPanelTitle + ".low")
@@ -581,7 +582,7 @@ Partial Public Class frmWPFChart
 
         Dim intCounter As Integer
 
-        For intCounter = 1 To StockChartX1.RecordCount
+        For intCounter = 0 To StockChartX1.RecordCount - 1
             dtmdate = StockChartX1.GetTimestampByIndex(intCounter)
             dblLastLPV = StockChartX1.GetValue(StockChartX1.Symbol + ".open", intCounter)
             dblLastHPV = StockChartX1.GetValue(StockChartX1.Symbol + ".high", intCounter)
@@ -631,7 +632,7 @@ L0:     Return False
         Try
             If FileName <> String.Empty Then StockChrt.SaveFile(FileName, JalvaDor.StockChartX.SerializationTypeEnum.Binary)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Save Chart", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -679,6 +680,7 @@ L0:     Return False
         m_SeriesNames.Add(StockChartX1.Symbol + ".close")
 
         While m_SeriesNames.Count < StockChartX1.SeriesCollection.Count
+            m_SeriesNames.Add(StockChartX1.SeriesCollection(m_SeriesNames.Count).FullName)
             System.Windows.Forms.Application.DoEvents()
         End While
         ws.Cells(1, 1) = "Date"
@@ -694,17 +696,17 @@ L0:     Return False
         For z = 0 To StockChartX1.RecordCount - 1
             tmpDate = StockChartX1.GetTimestampByIndex(z)
             SeriesNam = (tmpDate.ToString)
-            ws.Cells(z + 1, 1).Value = (SeriesNam)
-            ws.Cells(z + 1, 2).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".open", z)
-            ws.Cells(z + 1, 3).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".high", z)
-            ws.Cells(z + 1, 4).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".low", z)
-            ws.Cells(z + 1, 5).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".close", z)
+            ws.Cells(z + 2, 1).Value = (SeriesNam)
+            ws.Cells(z + 2, 2).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".open", z)
+            ws.Cells(z + 2, 3).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".high", z)
+            ws.Cells(z + 2, 4).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".low", z)
+            ws.Cells(z + 2, 5).Value = StockChartX1.GetValue(StockChartX1.Symbol + ".close", z)
             For c = 4 To m_SeriesNames.Count - 2  '' ********* Volume Missing!!!
                 Dim tmpValue As Double = StockChartX1.GetValue(m_SeriesNames(c).ToString, z)
                 ' -987654321 is the chart's empty-value marker, written to the sheet as 0.
                 If tmpValue = -987654321.0 Then tmpValue = 0
 
-                ws.Cells(z + 1, c + 3).Value = tmpValue
+                ws.Cells(z + 2, c + 3).Value = tmpValue
 
             Next c
 
@@ -1023,7 +1025,7 @@ L0:     Return False
 
 ' Any runtime error after the InputBox lands here, including bad cell values in the conversions.
 OnFailure:
-        EnableControls(False)
+        EnableControls(True)
         StockChartX1.Visibility = System.Windows.Visibility.Visible
         MsgBox("Invalid data selection. Please try again!", MsgBoxStyle.Exclamation, "Invalid Data")
         Exit Sub
@@ -1368,7 +1370,7 @@ OnFailure:
             ElseIf x = MsgBoxResult.No Then
                 Return True
             Else
-                SaveDialog()
+                SaveChart(StockChartX1)
                 Return True
             End If
         Else
@@ -1382,9 +1384,9 @@ OnFailure:
         Max = StockChartX1.GetMaxValue(StockChartX1.Symbol + ".high")
         Min = StockChartX1.GetMinValue(StockChartX1.Symbol + ".low")
         If Max - Min < 1 Then
-            StockChartX1.SetYScale(0, Max, 0.05)
+            StockChartX1.SetYScale(0, Max, Min)
         Else
-            StockChartX1.SetYScale(0, Max, 0.05)
+            StockChartX1.SetYScale(0, Max, Min)
         End If
 
     End Sub
@@ -1457,13 +1459,14 @@ OnFailure:
         Try
             ' The Bitmap is disposed before File.Delete because GDI+ keeps the source file locked
             ' while the image is open.
-            Dim nbmp As New System.Drawing.Bitmap(BMPName)
-            nbmp.Save(PNGName, System.Drawing.Imaging.ImageFormat.Png)
-            nbmp.Dispose()
+            Using nbmp As New System.Drawing.Bitmap(BMPName)
+                nbmp.Save(PNGName, System.Drawing.Imaging.ImageFormat.Png)
+            End Using
             System.IO.File.Delete(BMPName)
             Return True
         Catch ex As Exception
             Dim szErr As String = ex.Message
+            MessageBox.Show(szErr, "Save Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
 
@@ -1555,15 +1558,6 @@ OnFailure:
 
         If m_ctlData Is Nothing Then Exit Sub
 
-        LoadOhlcData(bars)
-        'Configure chart styles. 
-        StockChartX1.ScalePrecision = IIf(StockChartX1.Symbol.Contains("JPY"), 2, 4)
-        StockChartX1.RealTimeXLabels = True
-        StockChartX1.UpColor = CType(System.Windows.Media.ColorConverter.ConvertFromString(System.Drawing.Color.Green.Name), Windows.Media.Color)
-        StockChartX1.DownColor = CType(System.Windows.Media.ColorConverter.ConvertFromString(System.Drawing.Color.Red.Name), Windows.Media.Color)
-        StockChartX1.GridStroke = System.Windows.Media.Brushes.Gray
-        'End chart styles.
-
         If bars Is Nothing OrElse CInt(bars.Length) < m_Bars Then
             ' History is requested when no bars were given, or fewer than m_Bars. With m_Bars =
             ' 300 and 120 bars passed, the fetch happens.
@@ -1573,6 +1567,15 @@ OnFailure:
         If bars Is Nothing Then
             Exit Sub
         End If
+
+        LoadOhlcData(bars)
+        'Configure chart styles. 
+        StockChartX1.ScalePrecision = IIf(StockChartX1.Symbol.Contains("JPY"), 2, 4)
+        StockChartX1.RealTimeXLabels = True
+        StockChartX1.UpColor = CType(System.Windows.Media.ColorConverter.ConvertFromString(System.Drawing.Color.Green.Name), Windows.Media.Color)
+        StockChartX1.DownColor = CType(System.Windows.Media.ColorConverter.ConvertFromString(System.Drawing.Color.Red.Name), Windows.Media.Color)
+        StockChartX1.GridStroke = System.Windows.Media.Brushes.Gray
+        'End chart styles.
 
         ' With fewer than three bars the styling below and the scale-type check are skipped.
         If bars.Length < 3 Then
@@ -1742,13 +1745,11 @@ OnFailure:
         End If
 
         ' A call that finds queued bars replays them first, so bars reach the chart in arrival
-        ' order. If a replay is already running, this call returns and does not start a nested
-        ' one.
+        ' order. If a replay is already running, this call draws its own bar and does not start
+        ' a nested one.
         If m_BarCache.Count > 0 Then
             If Not emptyingBarCache Then
                 EmptyBarCache()
-            Else
-                Exit Sub
             End If
         End If
 
@@ -1868,7 +1869,7 @@ OnFailure:
             Dim LastHPV = StockChartX1.GetValue(StockChartX1.Symbol + ".high", rc)
             Dim LastLSV = StockChartX1.GetValue(StockChartX1.Symbol + ".low", rc)
             Dim LastHSV = StockChartX1.GetValue(StockChartX1.Symbol + ".close", rc)
-            Dim Volume As Integer
+            Dim Volume As Integer = CInt(StockChartX1.GetValue(StockChartX1.Symbol + ".volume", rc))
 
             ' Dates go to the engine as strings in the current culture's DateTime format, together
             ' with their character length.
@@ -2159,6 +2160,7 @@ OnFailure:
 
     Public Sub DrawText(ByVal panelIndex As Integer, ByVal key As String, ByVal x As Double, ByVal y As Double, ByVal textValue As String) Implements Welvarix.Analysis.IChartPlotter.DrawText
         Dim s As StaticText = StockChartX1.AddStaticText(textValue, key, System.Windows.Media.Brushes.Blue, 10, panelIndex)
+        s.SetXYValues(x, y, x, y)
     End Sub
 
     Public Sub UpdateText(ByVal panelIndex As Integer, ByVal key As String, ByVal x As Double, ByVal y As Double, ByVal textValue As String) Implements Welvarix.Analysis.IChartPlotter.UpdateText
@@ -2291,7 +2293,9 @@ OnFailure:
         ' mnuEditObject_Click casts to FibonacciRetracements on that basis.
         If m_objectType = 7 Then
             mnuEditObject.Properties.Text = "Edit Fibonacci Retracements"
-            ctmEditObject.Commands.Add(mnuEditObject)
+            If ctmEditObject.Commands.Count <= 5 Then
+                ctmEditObject.Commands.Add(mnuEditObject)
+            End If
         Else
             If ctmEditObject.Commands.Count > 5 Then
                 ctmEditObject.Commands.RemoveAt(5)
