@@ -282,8 +282,7 @@ Partial Public Class ctlWelvarix
     Private Function ValidateSettings() As Boolean
         Dim isValid As Boolean = False
 
-        ' Only the first empty field gets an error, checked in this order. SL and TP are not
-        ' checked for empty here.
+        ' Only the first empty field gets an error, checked in this order.
         If cboTradingCurrency1.Text = String.Empty Then
             epTrading.SetError(cboTradingCurrency1, "Select Currency1")
             isValid = False
@@ -304,6 +303,12 @@ Partial Public Class ctlWelvarix
             isValid = False
         ElseIf txtTradingVolume.Text = String.Empty Then
             epTrading.SetError(txtTradingVolume, "Enter Volume Value")
+            isValid = False
+        ElseIf txtTradingSL.Text = String.Empty Then
+            epTrading.SetError(txtTradingSL, "Enter Stop Loss Value")
+            isValid = False
+        ElseIf txtTradingTP.Text = String.Empty Then
+            epTrading.SetError(txtTradingTP, "Enter Take Profit Value")
             isValid = False
         ElseIf cboTradingCurrency1.Text <> String.Empty And cboTradingCurrency2.Text <> String.Empty Then
             isValid = ValidateCurrencyPair()
@@ -328,9 +333,12 @@ Partial Public Class ctlWelvarix
                 ' fires SelectedIndexChanged, which refreshes the current-value boxes.
                 cboTradingCurrency1.SelectedIndex = cboTradingCurrency1.Items.IndexOf(f.ValidCurrency.Substring(0, 3))
                 cboTradingCurrency2.SelectedIndex = cboTradingCurrency2.Items.IndexOf(f.ValidCurrency.Substring(3))
+                f.Dispose()
+                ' The pair now in the combos, the one chosen, is checked again.
+                isValid = Constants.WELVARIX_CURRENCIES.Contains("^" + cboTradingCurrency1.Text + cboTradingCurrency2.Text)
 
             End If
-            Return ShowDigitMessage(currentpair)
+            Return isValid AndAlso ShowDigitMessage(currentpair)
         Else
             Return isValid
         End If
