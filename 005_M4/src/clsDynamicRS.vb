@@ -138,8 +138,9 @@ Public Class clsDynamicRS
     Public Sub Calculate()
         Dim hh As Double
         Dim ll As Double
-        ' The first average is taken at bar period + 5, so at least period + 6 bars are needed.
-        If lastBarIdx < (period + MAGIC_NUMBER) Then ' Not enough data to calculate
+        ' The first band value is taken at bar period + 5 + SMAPeriod, so at least
+        ' period + 6 + SMAPeriod bars are needed.
+        If lastBarIdx < (period + MAGIC_NUMBER + SMAPeriod) Then ' Not enough data to calculate
             bCalculated = False
         Else
             ' Limits history to the last 500 averages. E.g. lastBarIdx 1000 and period 20:
@@ -306,7 +307,7 @@ Public Class clsDynamicRS
         End If
 
         ' Data update
-        lstDataMid(lstDataMid.Count - 1) = (hh_value + ll_value) / 2.0
+        lstDataMid(lstDataMid.Count - 1) = If(hh_value > 0.0 AndAlso ll_value > 0.0, (hh_value + ll_value) / 2.0, 0.0)
         lstDataUp(lstDataUp.Count - 1) = hh_value
         lstDataDown(lstDataDown.Count - 1) = ll_value
 
