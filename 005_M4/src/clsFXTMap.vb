@@ -58,9 +58,9 @@ Public Class clsFXTMap
         lstCloses = New List(Of Double)
 
         ' Each window spans KPeriod + 1 bars, curIndex to curIndex + KPeriod, giving MaxBars -
-        ' KPeriod + 1 entries. lLow starts at 9999, so lows are only found for prices below that.
+        ' KPeriod + 1 entries. lLow starts at Double.MaxValue, so any price can be the lowest.
         While curIndex <= lastBarIdx - KPeriod
-            lLow = 9999
+            lLow = Double.MaxValue
             lHigh = 0
 
             If Not inputChartCtl Is Nothing Then
@@ -74,8 +74,8 @@ Public Class clsFXTMap
                     lHigh = IIf(lCurHigh > lHigh, lCurHigh, lHigh)
                 Next
                 ' This close and the one below come from the same bar, zero-based curIndex +
-                ' KPeriod - 1, one before the window's last bar.
-                lClose = inputChartCtl.StockChartX1.GetValue(inputChartCtl.StockChartX1.Symbol & ".close", curIndex + KPeriod)
+                ' KPeriod, the window's last bar.
+                lClose = inputChartCtl.StockChartX1.GetValue(inputChartCtl.StockChartX1.Symbol & ".close", curIndex + KPeriod + 1)
             ElseIf Not m_BarData Is Nothing Then
                 For j As Integer = curIndex To curIndex + KPeriod
                     lClose = m_BarData.lstBarData(j).LowPrice
@@ -84,7 +84,7 @@ Public Class clsFXTMap
                     lLow = IIf(lClose < lLow, lClose, lLow)
                     lHigh = IIf(lCurHigh > lHigh, lCurHigh, lHigh)
                 Next
-                lClose = m_BarData.lstBarData(curIndex + KPeriod - 1).ClosePrice
+                lClose = m_BarData.lstBarData(curIndex + KPeriod).ClosePrice
             End If
 
             lstLowest.Add(lLow)
@@ -100,13 +100,13 @@ Public Class clsFXTMap
         Dim topsum As Double
 
         ' mainLine, DLine and signalLine are never cleared, so each call appends. Each %K sums
-        ' KSlowing entries starting at the current one, fewer near the end; a window with no
+        ' KSlowing entries ending at the current one, fewer near the start; a window with no
         ' high-low range gives NaN or Infinity, not an exception.
         While curIndex < lstCloses.Count
             bottomsum = 0
             topsum = 0
-            For xp As Integer = Start_Position To Start_Position + KSlowing - 1
-                If xp > lstCloses.Count - 1 Then Exit For
+            For xp As Integer = Start_Position - KSlowing + 1 To Start_Position
+                If xp < 0 Then Continue For
 
                 bottomsum += lstCloses.Item(xp) - lstLowest.Item(xp)
                 topsum += lstHighest.Item(xp) - lstLowest.Item(xp)
@@ -149,7 +149,7 @@ Public Class clsFXTMap
         'Zur Berechnung werden nur die letzten n Perioden ( Schlusskürse) verwendet oder?
         'Start configured bars back in history
         Dim curIndex As Integer = Start_Position
-        lLow = 9999
+        lLow = Double.MaxValue
         lHigh = 0
 
         If Not inputChartCtl Is Nothing Then
@@ -184,9 +184,9 @@ Public Class clsFXTMap
             lstCloses(lstCloses.Count - 1) = lClose
         End If
 
-        ' Sums the KSlowing entries just before the newest one, e.g. with 20 entries and KSlowing
-        ' 3 it uses indexes 16 to 18.
-        Start_Position = lstCloses.Count - KSlowing - 1
+        ' Sums the last KSlowing entries, including the newest one, e.g. with 20 entries and KSlowing
+        ' 3 it uses indexes 17 to 19.
+        Start_Position = lstCloses.Count - KSlowing
         If Start_Position < 0 Then Start_Position = 0
 
         Dim bottomsum As Double
@@ -199,12 +199,12 @@ Public Class clsFXTMap
         Next
 
         If newBar = True Then
-            ' Here %K is the newest bar's raw value, not the slowed sum used in
+            ' Here %K is the slowed sum, as in
             ' StochasticOscillator.
-            mainLine.Add(((lClose - lLow) / (lHigh - lLow)) * 100.0#)
+            mainLine.Add(bottomsum / topsum * 100#)
             DLine.Add((bottomsum / KSlowing) / (topsum / KSlowing) * 100.0#)
         Else
-            mainLine(mainLine.Count - 1) = ((lClose - lLow) / (lHigh - lLow)) * 100.0#
+            mainLine(mainLine.Count - 1) = bottomsum / topsum * 100#
             DLine(DLine.Count - 1) = (bottomsum / KSlowing) / (topsum / KSlowing) * 100.0#
         End If
 
@@ -277,15 +277,15 @@ Public Class clsFXTMap
         Dim prevMACD As Double
 
         ' Walks back from the newest bar; lstData(0) is never set here. Oscillator values are
-        ' taken one entry before the newest, and the histogram (MACD minus smoothed MACD) is
+        ' taken from the newest entry back, and the histogram (MACD minus smoothed MACD) is
         ' compared with the bar before.
         For i As Integer = MaxBars - 1 To 1 Step -1
             ' Stops once either oscillator index falls below 2 or the MACD buffers run out;
             ' earlier signals keep 0.
             If curSigIdx < 2 Or curMainIdx < 2 Or curIdx >= bufMACD.Length OrElse curIdx >= bufMACD_Weighted.Length Then Exit Sub
 
-            cursigVal = signalLine(curSigIdx - 1)
-            curMainVal = mainLine(curMainIdx - 1)
+            cursigVal = signalLine(curSigIdx)
+            curMainVal = mainLine(curMainIdx)
 
             curMACD = bufMACD(bufMACD.Length - curIdx) - bufMACD_Weighted(bufMACD_Weighted.Length - curIdx)
             prevMACD = bufMACD(bufMACD.Length - curIdx - 1) - bufMACD_Weighted(bufMACD_Weighted.Length - curIdx - 1)
@@ -330,9 +330,9 @@ Public Class clsFXTMap
         Dim curIdx As Integer = 0
         Dim lstLatest() As Double
 
-        ReDim lstLatest(MaxBars - 1)
+        ReDim lstLatest(25)
 
-        ' Copies 26 closes ending at the newest bar into the front of lstLatest, oldest first;
+        ' Copies 26 closes ending at the newest bar into lstLatest, oldest first;
         ' chart indexes are one higher than bar list indexes.
         For i As Integer = lastBarIdx - 26 + 2 To lastBarIdx + 1
             If Not inputChartCtl Is Nothing Then
@@ -368,7 +368,7 @@ Public Class clsFXTMap
         bufMACD_Weighted(bufMACD_Weighted.Length - 1) = (overSoldMult * bufMACD(bufMACD.Length - 1)) + (overBoughtMult * bufMACD_Weighted(bufMACD_Weighted.Length - 2))
 
         'Update custom oscillator
-        UpdateStochasticOscillator(14, 5, 3, newBar)
+        UpdateStochasticOscillator(14, 3, 5, newBar)
 
         'Fill the list of oscillator values
         Dim cursigVal As Double
