@@ -2,9 +2,9 @@ Public Class clsMA
     'Calculate SMA on double array
     Public Shared Function SMA(input As Double(), SMAPeriod As Integer) As Double()
         Dim retArray As New List(Of Double)
-        ' Periods longer than the input become input length - 1. Output has input.Length -
+        ' Periods longer than the input become the input length. Output has input.Length -
         ' SMAPeriod + 1 values, e.g. 5 inputs with period 3 give 3 averages.
-        SMAPeriod = IIf(SMAPeriod > input.Length, input.Length - 1, SMAPeriod)
+        SMAPeriod = IIf(SMAPeriod > input.Length, input.Length, SMAPeriod)
         'SMA=avg(Sum(N
         Dim Sum As Double = 0
         ' Preload SMAPeriod - 1 values so the loop below only adds the newest and drops the
@@ -27,7 +27,7 @@ Public Class clsMA
         If input.Count < 1 Then
             Return Nothing
         End If
-        SMAPeriod = IIf(SMAPeriod > input.Count, input.Count - 1, SMAPeriod)
+        SMAPeriod = IIf(SMAPeriod > input.Count, input.Count, SMAPeriod)
 
         Dim Sum As Double = 0
         For i As Integer = 0 To SMAPeriod - 2
@@ -63,20 +63,22 @@ Public Class clsMA
         'MOVING_AVERAGE_LINEAR_WEIGHTED = SUM(from 1 to the LWMA period) X (timeframe of the lwma) / sum of number(within that LWMA)
         Dim Sum As Double = 0
         Dim SumOfNum As Integer = 0
-        ' Weights are each element's position from the array start (i + 1), not inside the window;
-        ' period 3 first uses 1, 2, 3 over 6.
+        Dim Total As Double = 0
+        ' Weights run 1 to period inside each window, so period 3 uses 1, 2, 3 over 6.
         For i As Integer = 0 To LWMAPeriod - 1
             Sum += input(i) * (i + 1)
             SumOfNum += (i + 1)
+            Total += input(i)
         Next
         For i As Integer = LWMAPeriod To input.Length
             retArray.Add(Sum / SumOfNum) 'Add LWMA value
             ' The last window's average is added before this exit.
             If i = input.Length Then Exit For
-            Sum -= (input(i - LWMAPeriod) * (i - LWMAPeriod + 1))
-            SumOfNum -= (i - LWMAPeriod + 1)
-            Sum += input(i) * (i + 1)
-            SumOfNum += (i + 1)
+            ' Every weight in the window drops by one, the oldest to 0, and the new entry gets period.
+            Sum -= Total
+            Total -= input(i - LWMAPeriod)
+            Sum += input(i) * LWMAPeriod
+            Total += input(i)
         Next
         Return retArray.ToArray
     End Function
