@@ -369,7 +369,7 @@ Public Class clsMT4OrderManagement
         Select Case gap
             Case Is < 20
                 Return retValue
-            Case 20 To 39
+            Case Is < 40
                 ' Each gap band uses its own pair of Fibonacci ratios. For example, gap 50, open
                 ' 1.20000 and point 0.00001 give [0] 1.19969, [1] 1.19975 and [2] floor(30.9)
                 ' points, which is 0.00030.
@@ -377,25 +377,25 @@ Public Class clsMT4OrderManagement
                 retValue(1) = open - (gap * 0.618 * pointValue)
                 retValue(2) = Math.Floor(gap * 0.786) * pointValue
                 retValue(3) = Math.Floor(gap * 0.786) * pointValue
-            Case 40 To 59
+            Case Is < 60
                 retValue(0) = open - (gap * 0.618 * pointValue)
                 retValue(1) = open - (gap * 0.5 * pointValue)
                 retValue(2) = Math.Floor(gap * 0.618) * pointValue
                 retValue(3) = Math.Floor(gap * 0.618) * pointValue
-            Case 60 To 99
+            Case Is < 100
                 retValue(0) = open - (gap * 0.5 * pointValue)
                 retValue(1) = open - (gap * 0.382 * pointValue)
                 retValue(2) = Math.Floor(gap * 0.5) * pointValue
                 retValue(3) = Math.Floor(gap * 0.5) * pointValue
             Case Is >= 100
                 retValue(0) = open - (gap * 0.382 * pointValue)
-                retValue(1) = retValue(0) + 30
+                retValue(1) = retValue(0) + (30 * pointValue)
                 retValue(2) = Math.Floor(gap * 0.382) * pointValue
                 retValue(3) = Math.Floor(gap * 0.382) * pointValue
         End Select
 
         ' Uses the same ratio as the gap band, floored, so gap 50 gives 30.
-        Dim contractSize As Integer = Math.Floor(IIf(gap < 20, gap, IIf(gap < 40, gap * 0.786, IIf(gap < 60, gap * 0.618, IIf(gap <= 99, gap * 0.5, IIf(gap >= 100, gap * 0.382, 0))))))
+        Dim contractSize As Integer = Math.Floor(IIf(gap < 20, gap, IIf(gap < 40, gap * 0.786, IIf(gap < 60, gap * 0.618, IIf(gap < 100, gap * 0.5, IIf(gap >= 100, gap * 0.382, 0))))))
         Dim numberOfPips As Integer = 0
         Dim buyLotSize As Integer = 0
         Dim sellLotSize As Integer = 0
