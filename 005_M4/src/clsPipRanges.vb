@@ -86,7 +86,6 @@ Public Class clsPipRanges
             ' A missing pair, or an empty or non-numeric high or low, is skipped without touching
             ' the arrays.
             If respectiveCurrencyClass Is Nothing OrElse respectiveCurrencyClass.high Is Nothing OrElse respectiveCurrencyClass.high.Length = 0 OrElse respectiveCurrencyClass.low Is Nothing OrElse respectiveCurrencyClass.low.Length = 0 OrElse Not IsNumeric(respectiveCurrencyClass.low) OrElse Not IsNumeric(respectiveCurrencyClass.high) Then
-                bAddedAPair = False
                 Exit Sub
             End If
 
