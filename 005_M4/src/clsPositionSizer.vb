@@ -122,7 +122,7 @@ Public Class clsPositionSizer
                 ' entries (1, step 0) and (2, step 50) gives 1*100 + 2*50 = 200. A $200 budget at
                 ' $10 per pip then gives 2000 / 200 = 10.
                 relSize = (Me.m_percentageOfAccountAsDollars * 100 / Me.m_dollarsPerPip) / relSize
-                relSize = Math.Round(relSize, 2)
+                relSize = Math.Floor(relSize * 100) / 100
                 For posIndex = 0 To Me.m_numberOfPoints - 1
                     lotSizeTmp = relSize * Me.m_entryPoints(posIndex).scaleInRelativeSize / 100
                     lotSizeTmp = lotSizeTmp * 100

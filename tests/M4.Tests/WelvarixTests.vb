@@ -261,7 +261,7 @@ Public Class WelvarixTests
                          w.txtEntrySteps.Text = "10"
                          Assert.Empty(CloseDialogs(Sub() w.btnCalculatePositionSize.PerformClick()))
                          ' 200 $ over 1 lot unit at 20 pips and 1 at 10 pips: 200 * 100 / pip / 30 hundredths each.
-                         Dim lots As Double = Math.Floor(Math.Round(200 * 100 / pip / 30, 2)) / 100
+                         Dim lots As Double = Math.Floor(Math.Floor(200 * 100 / pip / 30 * 100) / 100) / 100
                          Assert.StartsWith("Entry - 1" & vbTab & Format(lots, "#0.00") & " Lots" & vbTab & "20 Pip Stop", w.lbPositionSizes.Items(0).Text)
                          Assert.StartsWith("Entry - 2" & vbTab & Format(lots, "#0.00") & " Lots" & vbTab & "10 Pip Stop", w.lbPositionSizes.Items(1).Text)
                      End Sub)
