@@ -112,10 +112,11 @@ Partial Public Class clsSweetSpotLines
 
         ' For example, 22 - (-5) = 27, and one wrap gives 3. With both inputs clamped the
         ' result is at most 35, so one subtraction of 24 is enough.
-        Dim temp As Byte = CType((curHour - hoursToSubtract), Byte)
-        temp = CType(IIf(temp >= 24, temp - 24, temp), Byte)
+        Dim temp As Integer = CInt(curHour) - CInt(hoursToSubtract)
+        temp = CType(IIf(temp >= 24, temp - 24, temp), Integer)
+        temp = CType(IIf(temp < 0, temp + 24, temp), Integer)
 
-        Return temp
+        Return CType(temp, Byte)
     End Function
 
 #End Region
