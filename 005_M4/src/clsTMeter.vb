@@ -46,7 +46,7 @@ Public Class clsTMeter
         ' Caps MaxBars so the first bar read, lastBarIdx - MaxBars - slow, is not below zero.
         ' Example: with 100 bars and slow 20, lastBarIdx is 99, so MaxBars is capped at 79 and the
         ' first bar is 0.
-        MaxBars = IIf(MaxNumOfBars > (lastBarIdx - slow), lastBarIdx - slow, MaxNumOfBars)
+        MaxBars = IIf(MaxNumOfBars > (lastBarIdx - slow), Math.Max(lastBarIdx - slow, 0), MaxNumOfBars)
         ReDim lstData(MaxBars)
         ' Needs slow > fast and at least slow + 1 bars. Otherwise Calculate and Update return at
         ' once.
@@ -73,8 +73,8 @@ Public Class clsTMeter
 
         last_idx = lastBarIdx + 1
         ATRPeriod = IIf(ATRPeriod > last_idx, last_idx, ATRPeriod)
-        ' Example: with 100 bars, MaxBars 79 and period 20, nStart is 2 and the loop runs to 81.
-        ' That gives 81 ranges in all (MaxBars + 2).
+        ' Example: with 100 bars, MaxBars 79 and period 20, nStart is 2 and the loop runs to 100.
+        ' That gives 100 ranges in all (MaxBars + period + 1).
         Dim nStart As Integer = Math.Max(last_idx - MaxBars - ATRPeriod + 1, 1) ' We compute to one bar ahead of MA start
 
         If Not inputChartCtl Is Nothing Then
@@ -86,7 +86,7 @@ Public Class clsTMeter
         End If
         lstTR.Add(high - low) ' true range
 
-        While nStart <= last_idx - ATRPeriod + 1
+        While nStart <= last_idx
             If Not inputChartCtl Is Nothing Then
                 high = inputChartCtl.StockChartX1.GetValue(inputChartCtl.StockChartX1.Symbol & ".high", nStart)
                 low = inputChartCtl.StockChartX1.GetValue(inputChartCtl.StockChartX1.Symbol & ".low", nStart)
@@ -215,12 +215,13 @@ Public Class clsTMeter
             lastBarIdx = inputChartCtl.StockChartX1.RecordCount - 1
         End If
         Dim last_idx As Integer = lastBarIdx + 1
-        Dim nStart As Integer = MASlow
+        Dim nStart As Integer = MASlow - 1
+        lstUpdate.Clear()
 
         If Not inputChartCtl Is Nothing Then
             ' Compute typical price
             For x As Integer = 0 To MASlow - 1
-                ' lstUpdate is appended to on every call and never cleared. LWMAUpdate reads only
+                ' lstUpdate is cleared at the start of every call. LWMAUpdate reads only
                 ' its last period entries, and both periods fit in the MASlow prices added here,
                 ' so only this call's prices count.
                 lstUpdate.Add((inputChartCtl.StockChartX1.GetValue(inputChartCtl.StockChartX1.Symbol & ".high", last_idx - nStart + x) + _
@@ -259,8 +260,8 @@ Public Class clsTMeter
 
 
     ''' <summary>
-    ''' Weights are x + 1, the position in the whole list, not 1 to period. Example: with 40 entries
-    ''' and period 20, the weights run 21 to 40 and sum to 610.
+    ''' Weights run 1 to period over the last period entries. Example: with period 20, the weights
+    ''' run 1 to 20 and sum to 210.
     ''' </summary>
     Private Function LWMAUpdate(ByVal input As List(Of Double), ByVal LWMAPeriod As Integer) As Double
         ' input       : double array from a to z
@@ -273,8 +274,8 @@ Public Class clsTMeter
         Dim lstLWMA As New List(Of Double)
 
         For x As Integer = input.Count - LWMAPeriod To input.Count - 1
-            weighted_sum += (input(x) * (x + 1))
-            period_sum += (x + 1)
+            weighted_sum += (input(x) * (x - (input.Count - LWMAPeriod) + 1))
+            period_sum += (x - (input.Count - LWMAPeriod) + 1)
         Next
         Return (weighted_sum / period_sum)
     End Function
@@ -333,12 +334,12 @@ Public Class clsTMeter
         '
         ' Compute SMA
         Dim lstSMA As New List(Of Double)
-        ' Averages the first SMAPeriod entries of input, not the last. The period is capped at the
+        ' Averages the last SMAPeriod entries of input. The period is capped at the
         ' input length. An empty input or a period of 0 gives 0 / 0, which is NaN.
         SMAPeriod = IIf(SMAPeriod > input.Length, input.Length, SMAPeriod)
 
         Dim period_total As Double = 0
-        For i As Integer = 0 To SMAPeriod - 1
+        For i As Integer = input.Length - SMAPeriod To input.Length - 1
             period_total += input(i)
         Next
 

@@ -80,6 +80,10 @@ Public Class FXDBTests
                        Dim meter As New clsTMeter(fxdb.m_ctlChart, Nothing, 3, 36, 0, CUInt(x.RecordCount - 1), True)
                        meter.Calculate()
                        Assert.Equal(Math.Round(meter.lstData.Last(), 6), Drawn(x, "TMeter").Last())
+                       ' An update without a new bar gives the newest value again.
+                       Dim newest As Double = meter.lstData.Last()
+                       meter.Update()
+                       Assert.Equal(newest, meter.lstData.Last(), 9)
                        Dim london As New clsSweetSpotLines(fxdb.m_ctlChart, -5, Color.Empty, Color.Black, Color.Empty)
                        Assert.NotEmpty(london.lstEuroSessions)
                        Assert.Equal(london.lstEuroSessions.Count, x.GetObjectCount(ObjectType.CHART_POLYGON))
