@@ -119,7 +119,7 @@ Public Class clsTPDots
         End If
         If bNewData Then
             ReDim Preserve typPrices(0 To typPrices.Length)
-            ReDim Preserve typPriceMA(0 To typPrices.Length)
+            ReDim Preserve typPriceMA(0 To typPriceMA.Length)
         End If
         typPrices(typPrices.Length - 1) = rawRes
 
