@@ -149,13 +149,12 @@ Public Class clsTrackUnavailableCurrencyPairs
         Dim strCurrencyPair As String = CStr(o)
         ' A pair that is not in the table gives Nothing, and CBool turns that into False. An
         ' unknown pair is therefore treated as already unavailable and only the message is sent.
+        SyncLock htCurrencyPairsAvailable
         Dim bAvailable As Boolean = CBool(htCurrencyPairsAvailable(strCurrencyPair))
 
         If bAvailable = True Then
-            ' The write is locked, but the read above and the list updates below are not.
-            SyncLock htCurrencyPairsAvailable
-                htCurrencyPairsAvailable(strCurrencyPair) = False
-            End SyncLock
+            ' The read, the write and the list updates below all run under the table lock.
+            htCurrencyPairsAvailable(strCurrencyPair) = False
             setStrengthsUnAvailForCurrencyPair(strCurrencyPair)
             newError = True
 
@@ -165,6 +164,7 @@ Public Class clsTrackUnavailableCurrencyPairs
             ReDim Preserve newErrorPairs(newErrorPairsCount - 1)
             newErrorPairs(newErrorPairsCount - 1) = strCurrencyPair
         End If
+        End SyncLock
 
         ' This runs on every report, even when the pair was already unavailable, so the user is
         ' told each time the feed reports the pair.
@@ -192,11 +192,28 @@ Public Class clsTrackUnavailableCurrencyPairs
     Public Sub ReportPairIsAvailable(ByVal strCurrencyPair As String)
         ' Runs on the caller's thread. An unknown pair reads as False, is added to the table as
         ' True and matches no case below.
+        SyncLock htCurrencyPairsAvailable
         Dim bAvailable As Boolean = CBool(htCurrencyPairsAvailable(strCurrencyPair))
         If bAvailable = False Then
             htCurrencyPairsAvailable(strCurrencyPair) = True
             setStrengthsAvailForCurrencyPair(strCurrencyPair)
+            Dim idx As Integer = -1
+            Dim i As Integer
+            For i = 0 To newErrorPairsCount - 1
+                If newErrorPairs(i) = strCurrencyPair Then
+                    idx = i
+                    Exit For
+                End If
+            Next
+            If idx > -1 Then
+                newErrorPairs.SetValue("", idx)
+                Array.Sort(newErrorPairs)
+                Array.Reverse(newErrorPairs)
+                ReDim Preserve newErrorPairs(newErrorPairs.Length() - 2)
+                newErrorPairsCount -= 1
+            End If
         End If
+        End SyncLock
     End Sub
 
     Public Function PairIsAvailable(ByVal strCurrencyPair As String) As Boolean
@@ -241,10 +258,9 @@ Public Class clsTrackUnavailableCurrencyPairs
     Private Sub addCurrencyToErrorList(ByVal strCurrency As String)
         If String.IsNullOrEmpty(strCurrency) Then Return
         Try
-            ' The first entry after a reset is added without checking the currency's flag. Later
-            ' entries are skipped when they are already listed or the currency was already
+            ' An entry is skipped when it is already listed or the currency was already
             ' unavailable, so the list holds only currencies newly affected since the last reset.
-            If newCurrencyStrengthsAffectedCount = 0 Then
+            If newCurrencyStrengthsAffectedCount = 0 AndAlso IsCurrencyStrengthAvail(strCurrency) Then
                 newCurrencyStrengthsAffectedCount += 1
                 ReDim newCurrencyStrengthsAffected(0)
                 newCurrencyStrengthsAffected(0) = strCurrency
