@@ -277,7 +277,14 @@ Public Class ctlFXDB
 
         ' The loaded chart replaces whatever the layout held, including the designer's chart and
         ' matrix.
+        Dim oldCharts As New List(Of Control)
+        For Each c As Control In TableLayoutPanel1.Controls
+            If TypeOf c Is ctlChart AndAlso Not c Is m_ctlChart Then oldCharts.Add(c)
+        Next
         TableLayoutPanel1.Controls.Clear()
+        For Each c As Control In oldCharts
+            c.Dispose()
+        Next
         TableLayoutPanel1.Controls.Add(m_ctlChart)
 
         m_ctlChart.m_ctlFXDB = Me
@@ -1170,14 +1177,17 @@ Public Class ctlFXDB
                                                 dbValue)
         End If
 
-        ' Only the colour of the last record changes here. A newly appended point keeps the value
-        ' 0.
+        ' Only the last record changes here. Codes 1, -1 and 2 set its value to 1 and its colour,
+        ' as ApplyFXTMap does.
         Select Case oFXTMap.lstData(oFXTMap.lstData.Length - 1)
             Case 1
+                m_ctlChart.StockChartX1.EditValue(objLabel, m_ctlChart.StockChartX1.GetJDate(m_ctlChart.StockChartX1.Symbol & ".close", recCount), 1)
                 m_ctlChart.StockChartX1.SetSeriesColorAtIndex(objLabel, recCount, System.Drawing.ColorTranslator.ToOle(clrHi))
             Case -1
+                m_ctlChart.StockChartX1.EditValue(objLabel, m_ctlChart.StockChartX1.GetJDate(m_ctlChart.StockChartX1.Symbol & ".close", recCount), 1)
                 m_ctlChart.StockChartX1.SetSeriesColorAtIndex(objLabel, recCount, System.Drawing.ColorTranslator.ToOle(clrLo))
             Case 2
+                m_ctlChart.StockChartX1.EditValue(objLabel, m_ctlChart.StockChartX1.GetJDate(m_ctlChart.StockChartX1.Symbol & ".close", recCount), 1)
                 m_ctlChart.StockChartX1.SetSeriesColorAtIndex(objLabel, recCount, System.Drawing.ColorTranslator.ToOle(clrEu))
         End Select
         m_ctlChart.StockChartX1.Update()
@@ -1274,7 +1284,7 @@ Public Class ctlFXDB
     ''' Undoes LoadChart_Start. m_pd is cleared, so later progress calls are ignored.
     ''' </summary>
     Private Sub LoadChart_SureFinished(ByVal pd As ProgressDialog, ByVal tag As Object)
-        m_ctlChart.SetEditing(False)
+        If Not m_ctlChart Is Nothing Then m_ctlChart.SetEditing(False)
         m_frmMain.EnableCharting(True)
         m_pd = Nothing
     End Sub
