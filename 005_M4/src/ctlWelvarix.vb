@@ -315,9 +315,9 @@ Partial Public Class ctlWelvarix
         c.xAxis().setLabelStyle("Arial Bold", 10, &H8000).setFontAngle(45)
         c.xAxis().setLabels(ModuleUtils.oPointData.getAllTimeIntervals(after, before))
 
-        ' The label step is one tenth of the whole series length, not of the visible subset.
+        ' The label step is one tenth of the visible subset length, not of the whole series.
         ' Math.Round rounds halves to even, so 45 points gives a step of 4.
-        Dim lengthTimeStampArray As Integer = ModuleUtils.oPointData.getAllTimeIntervals().Length
+        Dim lengthTimeStampArray As Integer = ModuleUtils.oPointData.getAllTimeIntervals(after, before).Length
         Dim every As Integer = CInt(Math.Round(lengthTimeStampArray * 0.1))
         c.xAxis().setLabelStep(every)
 
