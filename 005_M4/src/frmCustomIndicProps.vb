@@ -401,7 +401,7 @@ Public Class frmCustomIndicProps
 
         Me.Text = "TPDots parameters:"
         Me.Width = udPeriod.Right + 22
-        Me.Height = udPeriod.Bottom + 60 + btnOK.Height
+        Me.Height = chkMarkers.Bottom + 60 + btnOK.Height
         btnOK.TabIndex = 0
         btnCancel.TabIndex = 1
         lblPeriod.TabIndex = 2
@@ -497,10 +497,11 @@ Public Class frmCustomIndicProps
     ''' current type.
     ''' </summary>
     Private Sub UpdateParameters()
+        Dim lstOld As New ArrayList(lstParams)
         lstParams.Clear()
 
-        ' If a lookup or conversion throws, the list keeps only the values added before the
-        ' failure. When it comes back into the constructor, its Catch falls back to defaults.
+        ' If a lookup or conversion throws, the list is restored to its previous values and the
+        ' dialog stays open.
         Try
 
             Select Case indType
@@ -550,13 +551,16 @@ Public Class frmCustomIndicProps
                     lstParams.Add(CType(Me.Controls.Find("clrL", False)(0), NColorButton).Color)
             End Select
         Catch
+            lstParams.Clear()
+            lstParams.AddRange(lstOld)
+            Me.DialogResult = DialogResult.None
         End Try
     End Sub
 
 #Region " Event handling "
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' btnOK has DialogResult OK, so the form closes after this handler. The list is therefore
-        ' filled before the caller reads it.
+        ' btnOK has DialogResult OK, so the form closes after this handler unless the input could
+        ' not be read. The list is therefore filled before the caller reads it.
         Me.UpdateParameters()
     End Sub
 
