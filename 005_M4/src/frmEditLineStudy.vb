@@ -31,33 +31,33 @@ Public Class frmEditLineStudy
 
     ''' <summary>
     ''' Only the first failing box gets an error mark, because the checks are chained with ElseIf.
-    ''' Bounds are inclusive, so 0 and 1 pass. OrElse stops an empty box from reaching the Double
-    ''' conversion.
+    ''' Bounds are inclusive, so 0 and 1 pass. OrElse stops an empty or non-numeric box from reaching
+    ''' the Double conversion.
     ''' </summary>
     Private Function Validatepercentage() As Boolean
 
         Dim validatedOk As Boolean = True
         Me.epFibonacciRetracement.Clear()
 
-        If txtLinePM0.Text = String.Empty OrElse CType(txtLinePM0.Text, Double) < 0 Or CType(txtLinePM0.Text, Double) > 1 Then
+        If txtLinePM0.Text = String.Empty OrElse Not IsNumeric(txtLinePM0.Text) OrElse CType(txtLinePM0.Text, Double) < 0 OrElse CType(txtLinePM0.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM0, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM1.Text = String.Empty OrElse CType(txtLinePM1.Text, Double) < 0 Or CType(txtLinePM1.Text, Double) > 1 Then
+        ElseIf txtLinePM1.Text = String.Empty OrElse Not IsNumeric(txtLinePM1.Text) OrElse CType(txtLinePM1.Text, Double) < 0 OrElse CType(txtLinePM1.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM1, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM2.Text = String.Empty OrElse CType(txtLinePM2.Text, Double) < 0 Or CType(txtLinePM2.Text, Double) > 1 Then
+        ElseIf txtLinePM2.Text = String.Empty OrElse Not IsNumeric(txtLinePM2.Text) OrElse CType(txtLinePM2.Text, Double) < 0 OrElse CType(txtLinePM2.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM2, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM3.Text = String.Empty OrElse CType(txtLinePM3.Text, Double) < 0 Or CType(txtLinePM3.Text, Double) > 1 Then
+        ElseIf txtLinePM3.Text = String.Empty OrElse Not IsNumeric(txtLinePM3.Text) OrElse CType(txtLinePM3.Text, Double) < 0 OrElse CType(txtLinePM3.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM3, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM4.Text = String.Empty OrElse CType(txtLinePM4.Text, Double) < 0 Or CType(txtLinePM4.Text, Double) > 1 Then
+        ElseIf txtLinePM4.Text = String.Empty OrElse Not IsNumeric(txtLinePM4.Text) OrElse CType(txtLinePM4.Text, Double) < 0 OrElse CType(txtLinePM4.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM4, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM5.Text = String.Empty OrElse CType(txtLinePM5.Text, Double) < 0 Or CType(txtLinePM5.Text, Double) > 1 Then
+        ElseIf txtLinePM5.Text = String.Empty OrElse Not IsNumeric(txtLinePM5.Text) OrElse CType(txtLinePM5.Text, Double) < 0 OrElse CType(txtLinePM5.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM5, "Enter value between 0 and 1")
             validatedOk = False
-        ElseIf txtLinePM6.Text = String.Empty OrElse CType(txtLinePM6.Text, Double) < 0 Or CType(txtLinePM6.Text, Double) > 1 Then
+        ElseIf txtLinePM6.Text = String.Empty OrElse Not IsNumeric(txtLinePM6.Text) OrElse CType(txtLinePM6.Text, Double) < 0 OrElse CType(txtLinePM6.Text, Double) > 1 Then
             epFibonacciRetracement.SetError(txtLinePM6, "Enter value between 0 and 1")
             validatedOk = False
         End If
@@ -139,7 +139,7 @@ Public Class frmEditLineStudy
                 Me.Controls.Find("txtLineWght" + i.ToString(), False)(0).Text = Me.fibLine._lines(i).StrokeThickness
                 ' This relies on FromHtml being able to parse the text form of the line's brush.
                 Me.Controls.Find("txtLineColor" + i.ToString(), False)(0).BackColor = System.Drawing.ColorTranslator.FromHtml(Me.fibLine._lines(i).Stroke.ToString)
-                Me.Controls.Find("lblLine" + i.ToString(), False)(0).Text = "Line at " & fibLine._txts(i).Text.Substring(fibLine._txts(0).Text.IndexOf("("))
+                Me.Controls.Find("lblLine" + i.ToString(), False)(0).Text = "Line at " & fibLine._txts(i).Text.Substring(fibLine._txts(i).Text.IndexOf("("))
 
                 Me.GetStrokeType(Me.fibLine._lines(i), i)
 
@@ -155,7 +155,9 @@ Public Class frmEditLineStudy
             ' row.
             For i As Integer = 0 To fibLine._params.Count - 1
                 fibLine._params(i) = Me.Controls.Find("txtLinePM" + i.ToString(), False)(0).Text
-                fibLine._lines(i).StrokeThickness = Me.Controls.Find("txtLineWght" + i.ToString(), False)(0).Text
+                If IsNumeric(Me.Controls.Find("txtLineWght" + i.ToString(), False)(0).Text) Then
+                    fibLine._lines(i).StrokeThickness = Me.Controls.Find("txtLineWght" + i.ToString(), False)(0).Text
+                End If
                 color = Me.Controls.Find("txtLineColor" + i.ToString(), False)(0).BackColor
                 ' Alpha is carried over from the picked colour along with RGB.
                 fibLine._lines(i).Stroke = New System.Windows.Media.SolidColorBrush(System.Windows.Media.Color.FromArgb(color.A, color.R, color.G, color.B))
