@@ -83,6 +83,7 @@ Public Class frmFXDBIndicators
 
     ' Matching is by display text, so each constant is both label and key. Renaming one changes
     ' both.
+    If lstIndicators.SelectedItem Is Nothing Then Exit Sub
     Select Case lstIndicators.SelectedItem.ToString
 
       Case CANDLES
@@ -176,6 +177,7 @@ Public Class frmFXDBIndicators
                                     CType(params.Parameters.Item(2), Boolean))
         End Select
       End If
+      params.Dispose()
     End If
   End Sub
   ''' <summary>
