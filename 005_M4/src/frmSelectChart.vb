@@ -28,23 +28,23 @@ Public Class frmSelectChart
 
             Case "Minute"
                 m_selection.Periodicity = M4.DataServer.Interface.Periodicity.Minute
-                ' When start is not before end, start moves back 20 bars from its own value, e.g.
+                ' When start is not before end, start is set 20 bars before end, e.g.
                 ' interval 5 gives 100 minutes.
-                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtStart.Value.AddMinutes(-m_selection.Interval * 20)
+                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtEnd.Value.AddMinutes(-m_selection.Interval * 20)
 
             Case "Hour"
                 m_selection.Periodicity = M4.DataServer.Interface.Periodicity.Hour
-                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtStart.Value.AddHours(-m_selection.Interval * 20)
+                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtEnd.Value.AddHours(-m_selection.Interval * 20)
 
             Case "Day"
                 m_selection.Periodicity = M4.DataServer.Interface.Periodicity.Day
-                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtStart.Value.AddDays(-m_selection.Interval * 20)
+                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtEnd.Value.AddDays(-m_selection.Interval * 20)
 
 
             Case "Week"
                 m_selection.Periodicity = M4.DataServer.Interface.Periodicity.Week
-                ' A week bar counts as 7 days, so interval 1 moves start back 140 days.
-                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtStart.Value.AddDays(-m_selection.Interval * 20 * 7)
+                ' A week bar counts as 7 days, so interval 1 sets start 140 days before end.
+                If dtStart.Value >= dtEnd.Value Then dtStart.Value = dtEnd.Value.AddDays(-m_selection.Interval * 20 * 7)
 
 
         End Select
