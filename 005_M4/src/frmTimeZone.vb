@@ -17,7 +17,7 @@ Public Class frmTimeZone
         Next
 
         ' "Central Standard Time" is used when no TimeZone setting has been saved yet.
-        cmbTimeZone.SelectedIndex = cmbTimeZone.Items(M4.frmMain.GetM4Setting("TimeZone", "Central Standard Time")).Index
+        cmbTimeZone.SelectedIndex = cmbTimeZone.Items.IndexOf(M4.frmMain.GetM4Setting("TimeZone", "Central Standard Time"))
 
     End Sub
 
