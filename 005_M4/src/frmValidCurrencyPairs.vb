@@ -61,7 +61,7 @@ Public Class frmValidCurrencyPairs
             If nextColumn = i Then
                 lblCurrencyPair1.Text = lblCurrencyPair1.Text + Chr(13) + Chr(10) + Constants.WELVARIX_CURRENCIES(i).Replace("^", String.Empty)
 
-                If i + 1 < Constants.WELVARIX_CURRENCIES.Length - 1 Then
+                If i + 1 < Constants.WELVARIX_CURRENCIES.Length Then
                     lblCurrencyPair2.Text = lblCurrencyPair2.Text + Chr(13) + Chr(10) + Constants.WELVARIX_CURRENCIES(i + 1).Replace("^", String.Empty)
                 End If
 
