@@ -189,8 +189,8 @@ Public Class frmWeekendWarrior
     End Sub
 
     ''' <summary>
-    ''' Fills columns by position: index 1 gets values(0), index 2 gets values(1) and index 3 gets
-    ''' values(2). Reordering the columns in Load changes what lands where. A second row for the
+    ''' Fills columns by position: index 1 gets values(2), index 2 gets values(1) and index 3 gets
+    ''' values(0). Reordering the columns in Load changes what lands where. A second row for the
     ''' same symbol is never added.
     ''' </summary>
     Private Sub AddToGrid(ByVal values() As Double)
@@ -200,9 +200,9 @@ Public Class frmWeekendWarrior
 
         Dim row As DataRow = dtWWValues.NewRow
         row(0) = wwSymbol
-        row(1) = values(0)
+        row(1) = values(2)
         row(2) = values(1)
-        row(3) = values(2)
+        row(3) = values(0)
         ' Latest-price keys carry a "^" prefix. The price is formatted to four decimals before it
         ' is stored in the Double column.
         row(4) = String.Format("{0:n4}", m_frmMain.m_ctlData.m_latestPrices("^" & wwSymbol).Price)
@@ -472,7 +472,7 @@ Public Class frmWeekendWarrior
 
     Private Sub tmrWW_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrWW.Tick
 
-        ' Refreshes Last only for the row of the pair toggled most recently.
+        ' Refreshes Last for every row in the grid.
         UpdatePrice()
 
         Dim prevOpen As Double = 0
@@ -539,13 +539,11 @@ Public Class frmWeekendWarrior
     ''' </summary>
     Private Sub UpdatePrice()
 
-        Dim rows() As DataRow
-        rows = dtWWValues.Select("Symbol = '" & wwSymbol & "'")
-        If rows.Count > 0 Then
+        For Each row As DataRow In dtWWValues.Rows
 
-            rows(0)("Last") = String.Format("{0:n4}", m_frmMain.m_ctlData.m_latestPrices("^" & wwSymbol).Price)
+            row("Last") = String.Format("{0:n4}", m_frmMain.m_ctlData.m_latestPrices("^" & CStr(row("Symbol"))).Price)
 
-        End If
+        Next
 
     End Sub
 

@@ -253,8 +253,8 @@ Public Class MetaTraderTests
                            Dim i As Integer = bars.FindLastIndex(bars.Count - 2, Function(b) b.TradeDate.DayOfWeek = DayOfWeek.Friday)
                            Dim row As DataGridViewRow = f.dgvWWValues.Rows(0)
                            Assert.Equal("EURUSD", row.Cells("Symbol").Value)
-                           Assert.Equal(bars(i).ClosePrice, CDbl(row.Cells("Open").Value), 6)
-                           Assert.Equal(bars(i + 1).OpenPrice, CDbl(row.Cells("Close").Value), 6)
+                           Assert.Equal(bars(i + 1).OpenPrice, CDbl(row.Cells("Open").Value), 6)
+                           Assert.Equal(bars(i).ClosePrice, CDbl(row.Cells("Close").Value), 6)
                            Assert.Equal(Math.Round(Math.Abs(bars(i + 1).OpenPrice - bars(i).ClosePrice) / 0.0001, 2), CDbl(row.Cells("Range").Value), 6)
 
                            f.chkEURUSD.Checked = False
