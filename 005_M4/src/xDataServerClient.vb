@@ -97,7 +97,7 @@ Public Class xDataServerClient
 
   Public Sub ConnectToDSServer()
     Try
-      _authEvent = New Threading.ManualResetEvent(False)
+      If _authEvent Is Nothing Then _authEvent = New Threading.ManualResetEvent(False) Else _authEvent.Reset()
 
       'This code trys to resolve the adress given.
       'It can resolve both IP and hostname.
@@ -131,9 +131,14 @@ Public Class xDataServerClient
         _dataServerClient.SendStruct(authPs, AddressOf SendStructCB)
         _dataServerClient.StartReceiving()
 
-        ' Blocks the calling thread until DoHandleAuthentication sets the event. Receiving is
+        ' Blocks the calling thread until DoHandleAuthentication sets the event, or until the
+        ' answer wait time passes and a reconnect is scheduled. Receiving is
         ' started first so that the authentication answer can arrive while this waits.
-        _authEvent.WaitOne()
+        If _authEvent.WaitOne(PingAnswerWaitTime, False) = False Then
+          _connected = False
+          _reconnecting = True
+          _reconnectTimer.Start()
+        End If
       Else
         ShowError(" DataServer client could not connect to server. Try again.")
         'Start the reconnect timer
@@ -161,11 +166,14 @@ Public Class xDataServerClient
     _pingTimer.Stop()
     _reconnectTimer.Stop()
 
-    ' _subscribedSymbols is not cleared, unlike the quotes and pending histories.
+    ' _subscribedSymbols is cleared along with the quotes and pending histories.
     _authorized = False
     _connected = False
+    _subscribedSymbols.Clear()
 
-    _dictHistories.Clear()
+    SyncLock _dictHistories
+      _dictHistories.Clear()
+    End SyncLock
 
     SyncLock _dictQuotes
       _dictQuotes.Clear()
@@ -173,7 +181,7 @@ Public Class xDataServerClient
 
     frmMain.m_Datafeed = String.Empty
 
-    _dataServerClient.Dispose()
+    If _dataServerClient Is Nothing = False Then _dataServerClient.Dispose()
   End Sub
 #End Region
 
@@ -230,7 +238,9 @@ Public Class xDataServerClient
     _subscribedSymbols.Add(symbol, True)
     ' _dictQuotes holds one entry for each subscribed symbol. This entry is what lets ticks for
     ' the symbol be stored.
-    _dictQuotes.Add(symbol, New Quote)
+    SyncLock _dictQuotes
+      _dictQuotes.Add(symbol, New Quote)
+    End SyncLock
     _dataServerClient.SendStruct(ps, AddressOf SendStructCB)
   End Sub
 
@@ -242,7 +252,9 @@ Public Class xDataServerClient
     ps.Subscribe = False
     ps.Symbol = symbol
     _subscribedSymbols.Remove(symbol)
-    _dictQuotes.Remove(symbol)
+    SyncLock _dictQuotes
+      _dictQuotes.Remove(symbol)
+    End SyncLock
 
     _dataServerClient.SendStruct(ps, AddressOf SendStructCB)
   End Sub
@@ -280,7 +292,9 @@ Public Class xDataServerClient
     ri.HistoryRequestData.BarSize = intv
     ri.HistoryRequestData.Symbol = sym
 
-    _dictHistories.Add(ps.RequestId, ri)
+    SyncLock _dictHistories
+      _dictHistories.Add(ps.RequestId, ri)
+    End SyncLock
 
     _dataServerClient.SendStruct(ps, AddressOf SendStructCB)
   End Sub
@@ -305,7 +319,9 @@ Public Class xDataServerClient
   ''' Guid.ToString uses the same format as the key made in HistoryRequest, so the keys match.
   ''' </summary>
   Public Sub DeleteHistory(ByVal requestId As System.Guid)
-    _dictHistories.Remove(requestId.ToString)
+    SyncLock _dictHistories
+      _dictHistories.Remove(requestId.ToString)
+    End SyncLock
   End Sub
 #End Region 'HistoryRequest/AnswerStorage
 
@@ -379,7 +395,7 @@ Public Class xDataServerClient
 #Region "Authentication"
   Private Sub DoHandleAuthentication(ByVal auth As ProtocolStructs.AuthenticationAnswerPS)
     Try
-      If String.IsNullOrEmpty(auth.Id) = True Then
+      If String.IsNullOrEmpty(auth.ClientId) = True Then
         _authorized = False
         _ctlData.OutputWindow1.DisplayConnectionStatus("Authorization failed", OutputWindow.OutputIcon.Warning)
       Else
@@ -438,10 +454,13 @@ Public Class xDataServerClient
 
   Private Sub DoHandleBarData(ByVal bd As ProtocolStructs.BarDataPS)
     ' Bars for unknown request ids, or ids already deleted or cleared by Disconnect, are dropped.
-    If _dictHistories.ContainsKey(bd.RequestId) = False Then
-      'UnknownRequestId - ignore
-      Exit Sub
-    End If
+    Dim holder As HistoryRequestDataHolder = Nothing
+    SyncLock _dictHistories
+      If _dictHistories.TryGetValue(bd.RequestId, holder) = False Then
+        'UnknownRequestId - ignore
+        Exit Sub
+      End If
+    End SyncLock
 
 
     ' BarIndex -1 marks the end of the bars for a request. The accumulated list itself is handed
@@ -449,9 +468,9 @@ Public Class xDataServerClient
     If bd.BarIndex = -1 Then
       'Alle bars zijn toegevoegd
       'raise historyRequestCompleted event
-      RaiseEvent HistoryReceived(bd.Data.Symbol, _dictHistories(bd.RequestId).BarData, _dictHistories(bd.RequestId).HistoryRequestData)
+      RaiseEvent HistoryReceived(bd.Data.Symbol, holder.BarData, holder.HistoryRequestData)
     Else
-      _dictHistories(bd.RequestId).BarData.Add(bd.Data)
+      holder.BarData.Add(bd.Data)
     End If
   End Sub
 
