@@ -1434,17 +1434,18 @@ InvalidDataSource:
     ''' <returns>True if "Save as PNG succeeded, return false on error.</returns>
     ''' <remarks></remarks>
     Private Function ConvertBMP(ByVal BMPName As String, ByVal PNGName As String) As Boolean
-        ' The bitmap is deleted only after the PNG is saved. On any error it stays on disk and
-        ' False is returned.
+        ' The bitmap is deleted only after the PNG is saved. On any error it stays on disk, the
+        ' error is shown and False is returned.
         Try
 
-            Dim bmp As New Bitmap(BMPName)
-            bmp.Save(PNGName, System.Drawing.Imaging.ImageFormat.Png)
-            bmp.Dispose()
+            Using bmp As New Bitmap(BMPName)
+                bmp.Save(PNGName, System.Drawing.Imaging.ImageFormat.Png)
+            End Using
             IO.File.Delete(BMPName)
             Return True
         Catch ex As Exception
             Dim ms As String = ex.Message
+            MessageBox.Show(ms, "Save Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
@@ -1755,12 +1756,10 @@ merr_Handler:
         End If
 
         ' During a flush emptyingRTCache is True, so a tick that arrives while the cache is still
-        ' non-empty returns here and does not start a second flush.
+        ' non-empty draws itself and does not start a second flush.
         If (m_RTCache.Count > 0) Then
             If (Not emptyingRTCache) Then
                 Me.EmptyRTPriceCache()
-            Else
-                Return
             End If
         End If
 
@@ -1845,12 +1844,10 @@ merr_Handler:
             Return
         End If
         ' emptyingBarCache stops a bar that arrives mid-flush from starting another flush; that
-        ' bar returns without being drawn.
+        ' bar is drawn on its own.
         If m_BarCache.Count > 0 Then
             If (Not emptyingBarCache) Then
                 Me.EmptyBarCache()
-            Else
-                Return
             End If
         End If
 

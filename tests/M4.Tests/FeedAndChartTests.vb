@@ -108,6 +108,18 @@ Public Class FeedAndChartTests
                        Dim x As AxSTOCKCHARTXLib.AxStockChartX = chart.StockChartX1
                        Assert.True(WaitFor(Function() x.GetValue("EURUSD.volume", x.RecordCount) = 0 AndAlso x.GetValue("EURUSD.close", x.RecordCount) = main.m_ctlData.m_Client.GetBid("EURUSD"), 10))
 
+                       ' A tick and a bar that come while the chart is edited are drawn once the editing ends.
+                       Dim records As Integer = x.RecordCount
+                       chart.SetEditing(True)
+                       chart.PriceUpdate("EURUSD", Date.Now, 1.5, 0)
+                       chart.SetEditing(False)
+                       Assert.Equal(1.5, x.GetValue("EURUSD.close", records))
+                       chart.SetEditing(True)
+                       chart.BarUpdate("EURUSD", Periodicity.Minutely, New DataManager.BarData With {.TradeDate = Date.Now, .OpenPrice = 1.4, .HighPrice = 1.6, .LowPrice = 1.3, .ClosePrice = 1.6})
+                       Assert.Equal(records, x.RecordCount)
+                       chart.SetEditing(False)
+                       Assert.Equal(records + 1, x.RecordCount)
+
                        main.cmdH1.PerformClick()
                        Dim hourly As ctlChart = main.ActiveChart()
                        Assert.NotSame(chart, hourly)
