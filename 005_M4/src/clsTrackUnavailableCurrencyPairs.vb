@@ -361,21 +361,6 @@ Public Class clsTrackUnavailableCurrencyPairs
             ReDim Preserve newCurrencyStrengthsAffected(newCurrencyStrengthsAffected.Length() - 2)
             newCurrencyStrengthsAffectedCount -= 1
         End If
-
-        idx = -1
-        For i = 0 To newErrorPairsCount - 1
-            If newErrorPairs(i) = strCurrency Then
-                idx = i
-                Exit For
-            End If
-        Next
-        If idx > -1 Then
-            newErrorPairs.SetValue("", idx)
-            Array.Sort(newErrorPairs)
-            Array.Reverse(newErrorPairs)
-            ReDim Preserve newErrorPairs(newErrorPairs.Length() - 2)
-            newErrorPairsCount -= 1
-        End If
         Select Case strCurrency
             Case "AUD"
                 currencyStrengthAvailAUD = True
