@@ -607,9 +607,10 @@ Public Class clsMatrix
         Dim strDaily As String = DDFDataManager.GetBarTypeString(Periodicity.Daily)
         Dim strHourly As String = DDFDataManager.GetBarTypeString(Periodicity.Hourly)
 
-        ' Mean of the 20-, 10- and 5-bar ATR of the daily bars. Example: 0.0120, 0.0100 and 0.0080
-        ' give 0.0100. Each ATR is 0 when the daily series is missing or has fewer than 3 bars.
-        IdealMaxRange = (LastATR(Symbol & "," & strDaily & ",1", 20) + LastATR(Symbol & "," & strDaily & ",1", 10) + LastATR(Symbol & "," & strDaily & ",1", 5)) / 3
+        ' Mean of the 20-, 10- and 5-bar ATR of the daily bars, in points like pipRange. Example:
+        ' 0.0120, 0.0100 and 0.0080 with a point of 0.0001 give 100. Each ATR is 0 when the daily
+        ' series is missing or has fewer than 3 bars.
+        IdealMaxRange = (LastATR(Symbol & "," & strDaily & ",1", 20) + LastATR(Symbol & "," & strDaily & ",1", 10) + LastATR(Symbol & "," & strDaily & ",1", 5)) / 3 / symbolPoint
 
         Dim maxNum As Double = HighestHigh(Symbol & "," & strHourly & ",1", 24)
         Dim minNum As Double = LowestLow(Symbol & "," & strHourly & ",1", 24)
@@ -619,7 +620,7 @@ Public Class clsMatrix
 
         If frmMain.m_Datafeed = "Barchart" Then
             currNum = Me.oData.GetLatestItem(Symbol, "bid")
-        Else
+        ElseIf Me.oData.m_Client IsNot Nothing Then
             currNum = Me.oData.m_Client.GetBid(Symbol)
         End If
 

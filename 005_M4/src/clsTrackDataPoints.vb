@@ -65,9 +65,9 @@ Public Class clsTrackDataPoints
 
     Public Function getLatestRS(ByVal currencyID As String) As Double
 
-        ' Reads the last slot of the array rather than the last counted point, and needs at least
-        ' one point stored.
-        Return m_pointData(m_pointData.Length - 1).strengthAtCurrency(currencyID)
+        ' Reads the last counted point, as the array may have empty slots after a resize, and needs
+        ' at least one point stored.
+        Return m_pointData(m_currentNumberOfPoints - 1).strengthAtCurrency(currencyID)
 
     End Function
 
@@ -299,7 +299,7 @@ Public Class clsTrackDataPoints
                                          oPointInTime.nzdJPYCurrencyPair.RS2 +
                                          oPointInTime.cadJPYCurrencyPair.RS2) / 6, 2)
 
-        oPointInTime.rsNZD = Math.Round((oPointInTime.nzdUSDCurrencyPair.RS2 +
+        oPointInTime.rsNZD = Math.Round((oPointInTime.nzdUSDCurrencyPair.RS1 +
                                          oPointInTime.nzdJPYCurrencyPair.RS1 +
                                          oPointInTime.nzdCHFCurrencyPair.RS1) / 3, 2)
 

@@ -64,7 +64,7 @@ Partial Public Class ctlWelvarix
         ' the TIC Data Server client (the Barchart feed has none).
         If m_ctlData.m_Client IsNot Nothing AndAlso LastTickTime.ToShortDateString <> "1/1/1900" Then
             Dim difference As TimeSpan = Now - LastTickTime
-            Dim totalSeconds As Integer = difference.Seconds
+            Dim totalSeconds As Double = difference.TotalSeconds
             If totalSeconds > MARGIN_HEIGHT Then
                 m_ctlData.m_Client.ConnectToDSServer()
                 m_ctlData.m_Client.ReSubscribeSymbols()
@@ -73,7 +73,7 @@ Partial Public Class ctlWelvarix
 
 
         ChartNextPoint()
-        txtNumberOfPointsInArray.Text = oPointData.CurrentNumberOfPoints.ToString
+        If oPointData IsNot Nothing Then txtNumberOfPointsInArray.Text = oPointData.CurrentNumberOfPoints.ToString
 
     End Sub
 

@@ -574,8 +574,7 @@ Public Class frmMT4NewOrder
     End Sub
 
     ''' <summary>
-    ''' Resets to "0" rather than empty, so the CDbl calls in the click handlers and
-    ''' ShowDigitMessage still parse.
+    ''' Resets to "0" rather than empty, so the CDbl calls in the click handlers still parse.
     ''' </summary>
     Private Sub ClearControls()
         txtSL.Text = 0
@@ -729,9 +728,9 @@ Public Class frmMT4NewOrder
     End Sub
 
     Private Function ShowDigitMessage(ByVal currencyPair As String) As Boolean
-        ' The digit-count check runs only when both SL and TP are positive. CDbl needs both text
-        ' boxes to hold numbers, which ClearControls and the KeyPress filters keep true.
-        If CDbl(txtSL.Text) > 0 And CDbl(txtTP.Text) > 0 Then
+        ' The digit-count check runs only when both SL and TP are positive. Val reads a box left
+        ' empty as 0.
+        If Val(txtSL.Text) > 0 And Val(txtTP.Text) > 0 Then
             Dim res As Boolean
 
             Try

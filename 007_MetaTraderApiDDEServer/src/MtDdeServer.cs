@@ -34,9 +34,8 @@ namespace MetaTraderApi.DDEServer
                     ddeServer.Register();
                     Servers.Add(service, ddeServer);
                 }
+                return Servers[service];
             }
-
-            return Servers[service];
         }
 
         private MtDdeServer(string service)

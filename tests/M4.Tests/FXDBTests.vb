@@ -158,6 +158,8 @@ Public Class FXDBTests
                        Assert.Equal(Math.Round(main.m_ctlData.getLatestRS("EUR"), 2).ToString(), m.lblRS1.Text)
                        Assert.Equal(Math.Round(main.m_ctlData.getLatestRS("USD"), 2).ToString(), m.lblRS2.Text)
                        Assert.NotNull(m.pictRSDiff.Image)
+                       ' The 24-hour range stays within 4.5 daily ranges, both in points.
+                       Assert.NotEqual(Color.LimeGreen, m.lblPipRange.ForeColor)
                    End Using
                End Sub)
     End Sub

@@ -132,7 +132,8 @@ Public Class MetaTraderTests
                            Assert.Equal({"Digit Info"}, Answer("OK", Sub() f.cmdBuy.PerformClick()))
                            Assert.False(mt.OrderSelect(1, MetaTraderApi.SelectMode.SELECT_BY_TICKET))
 
-                           f.txtSL.Text = "0"
+                           ' An emptied box means no level, as 0 does.
+                           f.txtSL.Text = ""
                            f.txtTP.Text = "0"
                            f.cmdBuy.PerformClick()
                            Dim ask As Double = mt.MarketInfo("EURUSD", MetaTraderApi.InfoMode.MODE_ASK)

@@ -50,6 +50,7 @@ Public Class WelvarixTests
     <Fact>
     Public Sub TheTimerFillsTheStrengthsZoneAlertsAndChartsFromTheQuotes()
         Dim threshold As Integer = ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS
+        Dim points As Integer = ModuleUtils.NUMBER_OF_POINTS_TO_KEEP
         ' A currency staying in a zone gets its alert at the next tick.
         ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = 0
         Try
@@ -73,6 +74,8 @@ Public Class WelvarixTests
                                  Assert.Equal(If(history.ZoneAlert, history.ZoneRange, ""), zones(cur).Text)
                              Next
                              Assert.Contains(zones.Values, Function(l) l.Text = "HIGH" OrElse l.Text = "LOW")
+                             ' NZD is the first currency of each of its pairs.
+                             Assert.Equal(Math.Round((tick.nzdUSDCurrencyPair.RS1 + tick.nzdJPYCurrencyPair.RS1 + tick.nzdCHFCurrencyPair.RS1) / 3, 2), tick.rsNZD)
 
                              Assert.NotNull(w.WinChartRelativeStrength.Chart)
                              Assert.NotNull(w.chartStrength.Chart)
@@ -85,9 +88,20 @@ Public Class WelvarixTests
                              w.cboBottomCurrency.SelectedIndex = w.cboBottomCurrency.Items.IndexOf("USD")
                              Assert.NotNull(w.chartHistory.Chart)
                              Assert.Equal(ModuleUtils.oPointData.CurrentNumberOfPoints, System.Text.RegularExpressions.Regex.Matches(w.chartHistory.ImageMap, "<area").Count)
+
+                             ' A raised cap leaves the latest strength readable before the next tick.
+                             w.txtNumOfPoints.Text = "600"
+                             w.cmdApply.PerformClick()
+                             Assert.Equal(ModuleUtils.oPointData.CurrentPointInTime.rsEUR, ModuleUtils.oPointData.getLatestRS("EUR"))
+
+                             ' A feed silent for over a minute is joined again at the next tick.
+                             LastTickTime = Now.AddSeconds(-65)
+                             GetType(ctlWelvarix).GetMethod("Timer1_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(w, New Object() {Nothing, EventArgs.Empty})
+                             Assert.True(WaitFor(Function() main.m_ctlData.OutputWindow1.lvMessages.Items.Cast(Of ListViewItem)().Count(Function(i) i.SubItems(1).Text.StartsWith("Authorized with ID")) = 2))
                          End Sub)
         Finally
             ModuleUtils.THRESHHOLD_FOR_RS_MONITORING_IN_SECONDS = threshold
+            ModuleUtils.NUMBER_OF_POINTS_TO_KEEP = points
         End Try
     End Sub
 
